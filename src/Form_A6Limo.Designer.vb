@@ -1,0 +1,379 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Form_A6Limo
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form_A6Limo))
+        Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
+        Me.copyright = New System.Windows.Forms.Label()
+        Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.CarDunkel = New System.Windows.Forms.Button()
+        Me.CarHell = New System.Windows.Forms.Button()
+        Me.Btn21 = New System.Windows.Forms.Button()
+        Me.Btn20 = New System.Windows.Forms.Button()
+        Me.Btn19 = New System.Windows.Forms.Button()
+        Me.Btn18 = New System.Windows.Forms.Button()
+        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
+        Me.ProgressBar1 = New System.Windows.Forms.ToolStripProgressBar()
+        Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog()
+        Me.Panel2 = New System.Windows.Forms.Panel()
+        Me.BtnExport = New Bunifu.Framework.UI.BunifuImageButton()
+        Me.BtnOpen = New System.Windows.Forms.Button()
+        Me.BtnSave = New System.Windows.Forms.Button()
+        Me.BtnRunter = New System.Windows.Forms.Button()
+        Me.BtnHoch = New System.Windows.Forms.Button()
+        Me.PCar = New BraroRex.TransparentPictureBox()
+        Me.PFelge2 = New BraroRex.TransparentPictureBox()
+        Me.PFelge1 = New BraroRex.TransparentPictureBox()
+        Me.PReifen2 = New BraroRex.TransparentPictureBox()
+        Me.PReifen1 = New BraroRex.TransparentPictureBox()
+        Me.PCarSchatten = New BraroRex.TransparentPictureBox()
+        Me.PResult = New BraroRex.TransparentPictureBox()
+        Me.StatusStrip1.SuspendLayout()
+        CType(Me.BtnExport, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PCar, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PFelge2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PFelge1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PReifen2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PReifen1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PCarSchatten, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PResult, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'OpenFileDialog1
+        '
+        Me.OpenFileDialog1.FileName = "OpenFileDialog1"
+        '
+        'copyright
+        '
+        Me.copyright.ForeColor = System.Drawing.Color.White
+        Me.copyright.Location = New System.Drawing.Point(21, 234)
+        Me.copyright.Name = "copyright"
+        Me.copyright.Size = New System.Drawing.Size(488, 18)
+        Me.copyright.TabIndex = 124
+        Me.copyright.Text = "© 2023 WelreRia.com"
+        Me.copyright.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'CarDunkel
+        '
+        Me.CarDunkel.BackColor = System.Drawing.Color.DimGray
+        Me.CarDunkel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CarDunkel.Location = New System.Drawing.Point(386, 197)
+        Me.CarDunkel.Name = "CarDunkel"
+        Me.CarDunkel.Size = New System.Drawing.Size(32, 24)
+        Me.CarDunkel.TabIndex = 114
+        Me.ToolTip1.SetToolTip(Me.CarDunkel, "Fahrzeugfarbe dunkel")
+        Me.CarDunkel.UseVisualStyleBackColor = False
+        '
+        'CarHell
+        '
+        Me.CarHell.BackColor = System.Drawing.Color.Silver
+        Me.CarHell.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CarHell.Location = New System.Drawing.Point(348, 197)
+        Me.CarHell.Name = "CarHell"
+        Me.CarHell.Size = New System.Drawing.Size(32, 24)
+        Me.CarHell.TabIndex = 112
+        Me.ToolTip1.SetToolTip(Me.CarHell, "Fahrzeugfarbe hell")
+        Me.CarHell.UseVisualStyleBackColor = False
+        '
+        'Btn21
+        '
+        Me.Btn21.BackColor = System.Drawing.Color.LightGray
+        Me.Btn21.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn21.Location = New System.Drawing.Point(267, 197)
+        Me.Btn21.Name = "Btn21"
+        Me.Btn21.Size = New System.Drawing.Size(75, 24)
+        Me.Btn21.TabIndex = 111
+        Me.Btn21.Text = "21"""
+        Me.ToolTip1.SetToolTip(Me.Btn21, "Felgen auf 21"" ändern")
+        Me.Btn21.UseVisualStyleBackColor = False
+        '
+        'Btn20
+        '
+        Me.Btn20.BackColor = System.Drawing.Color.LightGray
+        Me.Btn20.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn20.Location = New System.Drawing.Point(186, 197)
+        Me.Btn20.Name = "Btn20"
+        Me.Btn20.Size = New System.Drawing.Size(75, 24)
+        Me.Btn20.TabIndex = 110
+        Me.Btn20.Text = "20"""
+        Me.ToolTip1.SetToolTip(Me.Btn20, "Felgen auf 20"" ändern")
+        Me.Btn20.UseVisualStyleBackColor = False
+        '
+        'Btn19
+        '
+        Me.Btn19.BackColor = System.Drawing.Color.LightGray
+        Me.Btn19.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn19.Location = New System.Drawing.Point(105, 197)
+        Me.Btn19.Name = "Btn19"
+        Me.Btn19.Size = New System.Drawing.Size(75, 24)
+        Me.Btn19.TabIndex = 109
+        Me.Btn19.Text = "19"""
+        Me.ToolTip1.SetToolTip(Me.Btn19, "Felgen auf 19"" ändern")
+        Me.Btn19.UseVisualStyleBackColor = False
+        '
+        'Btn18
+        '
+        Me.Btn18.BackColor = System.Drawing.Color.LightGray
+        Me.Btn18.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn18.Location = New System.Drawing.Point(24, 197)
+        Me.Btn18.Name = "Btn18"
+        Me.Btn18.Size = New System.Drawing.Size(75, 24)
+        Me.Btn18.TabIndex = 108
+        Me.Btn18.Text = "18"""
+        Me.ToolTip1.SetToolTip(Me.Btn18, "Felgen auf 18"" ändern")
+        Me.Btn18.UseVisualStyleBackColor = False
+        '
+        'StatusStrip1
+        '
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ProgressBar1})
+        Me.StatusStrip1.Location = New System.Drawing.Point(0, 252)
+        Me.StatusStrip1.Name = "StatusStrip1"
+        Me.StatusStrip1.Size = New System.Drawing.Size(529, 22)
+        Me.StatusStrip1.SizingGrip = False
+        Me.StatusStrip1.TabIndex = 123
+        Me.StatusStrip1.Text = "StatusStrip1"
+        '
+        'ProgressBar1
+        '
+        Me.ProgressBar1.Name = "ProgressBar1"
+        Me.ProgressBar1.Size = New System.Drawing.Size(524, 16)
+        Me.ProgressBar1.Step = 1
+        Me.ProgressBar1.Style = System.Windows.Forms.ProgressBarStyle.Continuous
+        '
+        'Panel2
+        '
+        Me.Panel2.Location = New System.Drawing.Point(24, 26)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(394, 195)
+        Me.Panel2.TabIndex = 125
+        '
+        'BtnExport
+        '
+        Me.BtnExport.BackColor = System.Drawing.Color.SeaGreen
+        Me.BtnExport.Image = CType(resources.GetObject("BtnExport.Image"), System.Drawing.Image)
+        Me.BtnExport.ImageActive = Nothing
+        Me.BtnExport.Location = New System.Drawing.Point(434, 168)
+        Me.BtnExport.Name = "BtnExport"
+        Me.BtnExport.Size = New System.Drawing.Size(75, 53)
+        Me.BtnExport.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.BtnExport.TabIndex = 126
+        Me.BtnExport.TabStop = False
+        Me.ToolTip1.SetToolTip(Me.BtnExport, "Export komplett mit Skript auf SD-Karte")
+        Me.BtnExport.Zoom = 0
+        '
+        'BtnOpen
+        '
+        Me.BtnOpen.BackColor = System.Drawing.Color.LightGray
+        Me.BtnOpen.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.BtnOpen.Image = CType(resources.GetObject("BtnOpen.Image"), System.Drawing.Image)
+        Me.BtnOpen.Location = New System.Drawing.Point(434, 67)
+        Me.BtnOpen.Name = "BtnOpen"
+        Me.BtnOpen.Size = New System.Drawing.Size(75, 24)
+        Me.BtnOpen.TabIndex = 118
+        Me.ToolTip1.SetToolTip(Me.BtnOpen, "Felgen importieren")
+        Me.BtnOpen.UseVisualStyleBackColor = False
+        '
+        'BtnSave
+        '
+        Me.BtnSave.BackColor = System.Drawing.Color.LightGray
+        Me.BtnSave.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.BtnSave.Image = CType(resources.GetObject("BtnSave.Image"), System.Drawing.Image)
+        Me.BtnSave.Location = New System.Drawing.Point(434, 97)
+        Me.BtnSave.Name = "BtnSave"
+        Me.BtnSave.Size = New System.Drawing.Size(75, 24)
+        Me.BtnSave.TabIndex = 120
+        Me.ToolTip1.SetToolTip(Me.BtnSave, "Fahrzeug speichern als Bild")
+        Me.BtnSave.UseVisualStyleBackColor = False
+        '
+        'BtnRunter
+        '
+        Me.BtnRunter.BackColor = System.Drawing.Color.LightGray
+        Me.BtnRunter.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.BtnRunter.Image = CType(resources.GetObject("BtnRunter.Image"), System.Drawing.Image)
+        Me.BtnRunter.Location = New System.Drawing.Point(434, 127)
+        Me.BtnRunter.Name = "BtnRunter"
+        Me.BtnRunter.Size = New System.Drawing.Size(75, 35)
+        Me.BtnRunter.TabIndex = 121
+        Me.ToolTip1.SetToolTip(Me.BtnRunter, "Fahrzeug tieferlegen")
+        Me.BtnRunter.UseVisualStyleBackColor = False
+        '
+        'BtnHoch
+        '
+        Me.BtnHoch.BackColor = System.Drawing.Color.LightGray
+        Me.BtnHoch.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.BtnHoch.Image = CType(resources.GetObject("BtnHoch.Image"), System.Drawing.Image)
+        Me.BtnHoch.Location = New System.Drawing.Point(434, 26)
+        Me.BtnHoch.Name = "BtnHoch"
+        Me.BtnHoch.Size = New System.Drawing.Size(75, 35)
+        Me.BtnHoch.TabIndex = 116
+        Me.ToolTip1.SetToolTip(Me.BtnHoch, "Fahrzeug höherlegen")
+        Me.BtnHoch.UseVisualStyleBackColor = False
+        '
+        'PCar
+        '
+        Me.PCar.Image = My.Resources.Resources.a6_68153_hell
+        Me.PCar.Location = New System.Drawing.Point(33, 35)
+        Me.PCar.Name = "PCar"
+        Me.PCar.Size = New System.Drawing.Size(378, 195)
+        Me.PCar.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.PCar.TabIndex = 107
+        Me.PCar.TabStop = False
+        '
+        'PFelge2
+        '
+        Me.PFelge2.Image = My.Resources.Resources.felgen_02
+        Me.PFelge2.Location = New System.Drawing.Point(311, 137)
+        Me.PFelge2.Name = "PFelge2"
+        Me.PFelge2.Size = New System.Drawing.Size(43, 40)
+        Me.PFelge2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PFelge2.TabIndex = 119
+        Me.PFelge2.TabStop = False
+        '
+        'PFelge1
+        '
+        Me.PFelge1.Image = My.Resources.Resources.felgen_02
+        Me.PFelge1.Location = New System.Drawing.Point(77, 136)
+        Me.PFelge1.Name = "PFelge1"
+        Me.PFelge1.Size = New System.Drawing.Size(43, 40)
+        Me.PFelge1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PFelge1.TabIndex = 117
+        Me.PFelge1.TabStop = False
+        '
+        'PReifen2
+        '
+        Me.PReifen2.Image = My.Resources.Resources.reifen_ha1
+        Me.PReifen2.Location = New System.Drawing.Point(304, 131)
+        Me.PReifen2.Name = "PReifen2"
+        Me.PReifen2.Size = New System.Drawing.Size(57, 53)
+        Me.PReifen2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.PReifen2.TabIndex = 115
+        Me.PReifen2.TabStop = False
+        '
+        'PReifen1
+        '
+        Me.PReifen1.Image = My.Resources.Resources.reifen_va1
+        Me.PReifen1.Location = New System.Drawing.Point(70, 130)
+        Me.PReifen1.Name = "PReifen1"
+        Me.PReifen1.Size = New System.Drawing.Size(57, 53)
+        Me.PReifen1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.PReifen1.TabIndex = 113
+        Me.PReifen1.TabStop = False
+        '
+        'PCarSchatten
+        '
+        Me.PCarSchatten.Image = My.Resources.Resources.a6_68153_schatten
+        Me.PCarSchatten.Location = New System.Drawing.Point(33, 35)
+        Me.PCarSchatten.Name = "PCarSchatten"
+        Me.PCarSchatten.Size = New System.Drawing.Size(378, 195)
+        Me.PCarSchatten.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.PCarSchatten.TabIndex = 127
+        Me.PCarSchatten.TabStop = False
+        '
+        'PResult
+        '
+        Me.PResult.Location = New System.Drawing.Point(0, 0)
+        Me.PResult.Name = "PResult"
+        Me.PResult.Size = New System.Drawing.Size(377, 198)
+        Me.PResult.TabIndex = 122
+        Me.PResult.TabStop = False
+        Me.PResult.Visible = False
+        '
+        'Form_A6Limo
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Black
+        Me.ClientSize = New System.Drawing.Size(529, 274)
+        Me.Controls.Add(Me.BtnExport)
+        Me.Controls.Add(Me.copyright)
+        Me.Controls.Add(Me.StatusStrip1)
+        Me.Controls.Add(Me.CarDunkel)
+        Me.Controls.Add(Me.BtnOpen)
+        Me.Controls.Add(Me.CarHell)
+        Me.Controls.Add(Me.BtnSave)
+        Me.Controls.Add(Me.Btn21)
+        Me.Controls.Add(Me.Btn20)
+        Me.Controls.Add(Me.Btn19)
+        Me.Controls.Add(Me.Btn18)
+        Me.Controls.Add(Me.BtnRunter)
+        Me.Controls.Add(Me.BtnHoch)
+        Me.Controls.Add(Me.PCar)
+        Me.Controls.Add(Me.PFelge2)
+        Me.Controls.Add(Me.PFelge1)
+        Me.Controls.Add(Me.PReifen2)
+        Me.Controls.Add(Me.PReifen1)
+        Me.Controls.Add(Me.PCarSchatten)
+        Me.Controls.Add(Me.Panel2)
+        Me.Controls.Add(Me.PResult)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "Form_A6Limo"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Form_A6Limo"
+        Me.StatusStrip1.ResumeLayout(False)
+        Me.StatusStrip1.PerformLayout()
+        CType(Me.BtnExport, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PCar, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PFelge2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PFelge1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PReifen2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PReifen1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PCarSchatten, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PResult, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents BtnExport As Bunifu.Framework.UI.BunifuImageButton
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents copyright As System.Windows.Forms.Label
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents CarDunkel As System.Windows.Forms.Button
+    Friend WithEvents BtnOpen As System.Windows.Forms.Button
+    Friend WithEvents CarHell As System.Windows.Forms.Button
+    Friend WithEvents BtnSave As System.Windows.Forms.Button
+    Friend WithEvents Btn21 As System.Windows.Forms.Button
+    Friend WithEvents Btn20 As System.Windows.Forms.Button
+    Friend WithEvents Btn19 As System.Windows.Forms.Button
+    Friend WithEvents Btn18 As System.Windows.Forms.Button
+    Friend WithEvents BtnRunter As System.Windows.Forms.Button
+    Friend WithEvents BtnHoch As System.Windows.Forms.Button
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents PCar As TransparentPictureBox
+    Friend WithEvents PFelge2 As BraroRex.TransparentPictureBox
+    Friend WithEvents PFelge1 As BraroRex.TransparentPictureBox
+    Friend WithEvents PReifen2 As BraroRex.TransparentPictureBox
+    Friend WithEvents PReifen1 As BraroRex.TransparentPictureBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents PResult As BraroRex.TransparentPictureBox
+    Friend WithEvents PCarSchatten As BraroRex.TransparentPictureBox
+
+End Class
