@@ -250,9 +250,9 @@ Public Class Form_A6Avant
 
                 Dim targetDir As String = newFolder
 
-                For Each dir In IO.Directory.GetFiles(strPath, "*.*")
+                For Each foundFile In IO.Directory.GetFiles(strPath, "*.*")
                     d += 1
-                Next dir
+                Next foundFile
 
                 Try
                     ' The folder names are appended without a separator. For a drive root such as
