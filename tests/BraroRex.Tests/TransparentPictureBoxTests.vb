@@ -3,8 +3,7 @@ Public Class TransparentPictureBoxTests
     <Fact>
     Public Sub RimUnderTheBodyShowsThroughIt()
         Ui.Run(Sub()
-                   Dim form = Global.BraroRex.My.MyProject.Forms.FormA4Limo
-                   form.Show()
+                   Dim form = CType(Ui.Open("FormA4Limo"), FormA4Limo)
                    Dim rim As New Bitmap(43, 40)
                    Using g = Graphics.FromImage(rim)
                        g.Clear(Color.Red)

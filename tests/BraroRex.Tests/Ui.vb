@@ -2,6 +2,8 @@ Imports System.Collections.Concurrent
 Imports System.Reflection
 Imports System.Threading
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs the tests' window code on one thread, as the program does (the forms' default instances
 ''' belong to a thread), and answers the modal dialogs that the code under test opens.
@@ -38,11 +40,22 @@ Friend Module Ui
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
-    ''' <summary>Calls reply with the next modal dialog shown on this thread.</summary>
-    Sub Answer(reply As Action(Of Form))
+    ''' <summary>A form's default instance, shown as Main shows it.</summary>
+    Function Open(name As String) As Form
+        Dim form = CType(CallByName(Global.BraroRex.My.MyProject.Forms, name, CallType.Get), Form)
+        form.Show()
+        Return form
+    End Function
+
+    Function Part(Of T As Control)(form As Control, name As String) As T
+        Return CType(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>Calls reply with the next modal dialog of the kind (its class name) on this thread.</summary>
+    Private Sub Answer(kind As String, reply As Action(Of Form))
         Dim t As New Windows.Forms.Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
-                               Dim dialog = OpenDialog()
+                               Dim dialog = OpenDialog(kind)
                                If dialog Is Nothing Then Return
                                t.Dispose()
                                reply(dialog)
@@ -51,12 +64,12 @@ Friend Module Ui
     End Sub
 
     ' Mono's file and folder dialogs are not in Application.OpenForms: look through all windows.
-    Private Function OpenDialog() As Form
+    Private Function OpenDialog(kind As String) As Form
         Dim hwnd = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd")
         Dim windows = CType(hwnd.GetField("windows", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Collections.Hashtable)
         For Each window In windows.Values.Cast(Of Object).ToList()
             Dim f = TryCast(Control.FromHandle(CType(hwnd.GetProperty("Handle").GetValue(window), IntPtr)), Form)
-            If f IsNot Nothing AndAlso f.Visible AndAlso f.Modal Then Return f
+            If f IsNot Nothing AndAlso f.Visible AndAlso f.Modal AndAlso f.GetType().Name = kind Then Return f
         Next
         Return Nothing
     End Function
@@ -69,27 +82,27 @@ Friend Module Ui
         Return type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
     End Function
 
-    ''' <summary>Answers the next file dialog with path, the next folder dialog with folder.</summary>
+    ''' <summary>Answers the next file dialog with path, or the next folder dialog with folder.</summary>
     Sub Choose(path As String)
-        Answer(Sub(dialog)
-                   Dim owner = Field(dialog, "owner")
-                   If TypeOf owner Is FolderBrowserDialog Then
-                       CType(owner, FolderBrowserDialog).SelectedPath = path
-                       dialog.DialogResult = DialogResult.OK
-                   Else
-                       CType(Field(owner, "fileNameComboBox"), ComboBox).Text = path
-                       CType(Field(owner, "openSaveButton"), Button).PerformClick()
-                   End If
-               End Sub)
+        Answer("DialogForm", Sub(dialog)
+                                 Dim owner = Field(dialog, "owner")
+                                 If TypeOf owner Is FolderBrowserDialog Then
+                                     CType(owner, FolderBrowserDialog).SelectedPath = path
+                                     dialog.DialogResult = DialogResult.OK
+                                 Else
+                                     CType(Field(owner, "fileNameComboBox"), ComboBox).Text = path
+                                     CType(Field(owner, "openSaveButton"), Button).PerformClick()
+                                 End If
+                             End Sub)
     End Sub
 
-    ''' <summary>Confirms the next message box; returns a function that gives its text.</summary>
+    ''' <summary>Confirms the next message box; the function returned gives its text.</summary>
     Function Confirm() As Func(Of String)
         Dim text As String = Nothing
-        Answer(Sub(dialog)
-                   text = CStr(Field(dialog, "msgbox_text"))
-                   dialog.Close()
-               End Sub)
+        Answer("MessageBoxForm", Sub(dialog)
+                                     text = CStr(Field(dialog, "msgbox_text"))
+                                     dialog.Close()
+                                 End Sub)
         Return Function() text
     End Function
 
