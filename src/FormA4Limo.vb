@@ -242,6 +242,7 @@ Public Class FormA4Limo
 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim mySelectedPath As String = .SelectedPath
+                If Not mySelectedPath.EndsWith(IO.Path.DirectorySeparatorChar) Then mySelectedPath &= IO.Path.DirectorySeparatorChar
 
                 Dim Y As Integer = PCar.Location.Y
                 Dim Platzhalter As Integer = Y - 33
@@ -313,7 +314,7 @@ Public Class FormA4Limo
                 readFilePath2 = Application.StartupPath & "\files"
                 ' The picture is written into the source tree first so that the HMICarD4 copy
                 ' takes it along.
-                PResult.Image.Save(readFilePath2 & "\HMICarD4\68158.png", Imaging.ImageFormat.Png)
+                PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68158.png"), Imaging.ImageFormat.Png)
                 Dim Zielpfad As String = mySelectedPath
 
                 ' Anzahl Datein im Quellverzeichnis (source) ermitteln
@@ -323,8 +324,6 @@ Public Class FormA4Limo
 
                 ' Alle Dateien im zuvor übergebenen Speicherort kopieren lassen
                 Try
-                    ' The folder name is joined without a separator. It lands inside the card only
-                    ' when the selected path ends with a backslash, as a drive root does.
                     CopyDirectoryContents(readFilePath2 & "\_screens", Zielpfad & "_screens")
                     ProgressBar1.Value += (100 / d - 0.5).ToString("00")
                     CopyDirectoryContents(readFilePath2 & "\_utils", Zielpfad & "_utils")

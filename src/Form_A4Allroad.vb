@@ -260,14 +260,15 @@ Public Class Form_A4Allroad
 
             If (.ShowDialog() = DialogResult.OK) Then
                 selectedPath = .SelectedPath
+                If Not selectedPath.EndsWith(IO.Path.DirectorySeparatorChar) Then selectedPath &= IO.Path.DirectorySeparatorChar
 
 
                 ' Anpassung Reifen an Höhe des Fahrzeugs
                 Dim yAxis As Point = PCar.Location
                 Dim carPosY As Integer = yAxis.Y
-                ' The export measures the offset from 31, the top height. At Y = 35 posDiff is 4,
-                ' so the tyres go to 97 - 4 = 93.
-                Dim posDiff As Integer = carPosY - 31
+                ' Measured from 33, as the save does. At Y = 35 posDiff is 2, so the tyres go to
+                ' 97 - 2 = 95.
+                Dim posDiff As Integer = carPosY - 33
                 ' Bilder aus picturebox holen
                 Dim imgCar = New Bitmap(PCar.Image)
                 Dim imgCarSchatten = New Bitmap(PCarSchatten.Image)
@@ -334,7 +335,7 @@ Public Class Form_A4Allroad
                 Dim sdStick As String = selectedPath
 
                 ' Bild erzeugen
-                PResult.Image.Save(filesPath & "\HMICarD4\68167.png", ImageFormat.Png)
+                PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68167.png"), ImageFormat.Png)
 
                 ' Anzahl Objekte zählen
                 For Each foundFile As String In Directory.GetFiles(filesPath, "*.*")

@@ -288,6 +288,7 @@ Public Class Form_A4Avant
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 Dim Laufwerk = fbd.SelectedPath
+                If Not Laufwerk.EndsWith(IO.Path.DirectorySeparatorChar) Then Laufwerk &= IO.Path.DirectorySeparatorChar
 
                 'Bilder
                 Dim PWagen As Bitmap
@@ -351,7 +352,7 @@ Public Class Form_A4Avant
                 Dim myfolder As String = Application.StartupPath & "\files"
 
                 'BILD ERSTELLEN
-                Me.PResult.Image.Save(myfolder & "\HMICarD4\68157.png", System.Drawing.Imaging.ImageFormat.Png)
+                Me.PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68157.png"), System.Drawing.Imaging.ImageFormat.Png)
 
                 'AUF SD-KARTE KOPIEREN
                 Dim MyDir As String
@@ -364,8 +365,6 @@ Public Class Form_A4Avant
                     d = d + 1
                 Next
 
-                ' Target paths are joined without a separator, so they land inside the chosen
-                ' folder only when SelectedPath ends with a backslash, as a drive root does.
                 Try
 
                     'COPY files

@@ -119,9 +119,9 @@ Public Class Form_A4Cabrio
         felge1 = New Bitmap(PFelge1.Image)
         felge2 = New Bitmap(PFelge2.Image)
 
-        ' The composite has the size of PResult, and the car image is drawn at its origin, so
-        ' every other layer is placed relative to the car.
-        ResultBild = New Bitmap(377, 198)
+        ' The composite has the size of the body (PCar, 380 x 198), and the car image is drawn at
+        ' its origin, so every other layer is placed relative to the car.
+        ResultBild = New Bitmap(380, 198)
 
         Dim bildPosX1, bildPosY1 As Integer
         Dim bildPosX2, bildPosY2 As Integer
@@ -224,6 +224,7 @@ Public Class Form_A4Cabrio
 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim SD_PATH As String = SD.SelectedPath
+                If Not SD_PATH.EndsWith(IO.Path.DirectorySeparatorChar) Then SD_PATH &= IO.Path.DirectorySeparatorChar
 
                 '************************************************* Skripterstellung *************************************************
                 Dim autoY As Integer
@@ -244,7 +245,7 @@ Public Class Form_A4Cabrio
                 felge1 = New Bitmap(PFelge1.Image)
                 felge2 = New Bitmap(PFelge2.Image)
 
-                ResultBild = New Bitmap(377, 198)
+                ResultBild = New Bitmap(380, 198)
 
                 Dim bildPosX1, bildPosY1 As Integer
                 Dim bildPosX2, bildPosY2 As Integer
@@ -286,7 +287,7 @@ Public Class Form_A4Cabrio
                 ' The composite is written into the application's own HMICarD4 folder so it is
                 ' copied to the card with the other files. It is removed again only after a
                 ' successful export.
-                PResult.Image.Save(files & "\HMICarD4" & "\68169.png", System.Drawing.Imaging.ImageFormat.Png)
+                PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68169.png"), System.Drawing.Imaging.ImageFormat.Png)
                 '************************************************ Bilder kopieren ********************************************************
 
                 Dim destination As String = SD_PATH
@@ -301,8 +302,6 @@ Public Class Form_A4Cabrio
                 Next
 
                 Try
-                    ' The destination is joined without a separator, so it must end in a
-                    ' backslash, as a drive root such as "E:\" does.
                     CopyDirectoryContents(files + "\_screens", destination + "_screens")
                     ProgressBar1.Value = ProgressBar1.Value + (100 / d - 0.5).ToString("00")
                     CopyDirectoryContents(files + "\_utils", destination + "_utils")

@@ -245,6 +245,7 @@ Public Class Form_A5
             If .ShowDialog() = DialogResult.OK Then
 
                 Dim targetFolder = fbd.SelectedPath
+                If Not targetFolder.EndsWith(IO.Path.DirectorySeparatorChar) Then targetFolder &= IO.Path.DirectorySeparatorChar
 
                 Dim kopie As Bitmap
 
@@ -313,7 +314,7 @@ Public Class Form_A5
                 Dim imagefile As String = Application.StartupPath & "\files"
                 ' The composite is written into the HMICarD4 source folder so it goes out with the
                 ' helper files. It is deleted below only after a successful export.
-                PResult.Image.Save(imagefile + "\HMICarD4\68168.png", ImageFormat.Png)
+                PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68168.png"), ImageFormat.Png)
 
                 Dim B As String = targetFolder
 
@@ -325,8 +326,6 @@ Public Class Form_A5
 
                 Try
 
-                    ' Names are appended without a separator, so the layout assumes a drive root
-                    ' such as E:\ whose path already ends in a backslash.
                     CopyDirectoryContents(imagefile + "\_screens", B + "_screens")
                     Dim prog As Double = 100 / d - 0.5
                     ProgressBar1.Value += prog.ToString("00")

@@ -265,6 +265,7 @@ Public Class Form_A6Allroad
             If .ShowDialog = DialogResult.OK Then
 
                 Dim selectedFolderPath As String = FolderBrowser1.SelectedPath
+                If Not selectedFolderPath.EndsWith(IO.Path.DirectorySeparatorChar) Then selectedFolderPath &= IO.Path.DirectorySeparatorChar
 
                 Dim deltaY = PCar.Location.Y - 33
 
@@ -329,7 +330,7 @@ Public Class Form_A6Allroad
 
                 ' The picture is written into files\HMICarD4 so that the HMICarD4 copy below
                 ' carries it to the card. It is deleted again only after a successful export.
-                PResult.Image.Save(appPath & "\HMICarD4\68158.png", System.Drawing.Imaging.ImageFormat.Png)
+                PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68158.png"), System.Drawing.Imaging.ImageFormat.Png)
 
                 Dim destPath = selectedFolderPath
 
@@ -339,8 +340,6 @@ Public Class Form_A6Allroad
 
 
                 Try
-                    ' Folder names are appended without a separator. This expects SelectedPath to
-                    ' end in a backslash, as a drive root like E:\ does.
                     CopyDirectoryContents(appPath & "\_screens", destPath & "_screens")
 
 

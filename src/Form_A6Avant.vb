@@ -202,6 +202,7 @@ Public Class Form_A6Avant
             .Description = "ACHTUNG! Einen LEEREN Wechseldatenträger (SD-Karte) auswählen:"
             If .ShowDialog() = DialogResult.OK Then
                 Dim newFolder = FBD.SelectedPath
+                If Not newFolder.EndsWith(IO.Path.DirectorySeparatorChar) Then newFolder &= IO.Path.DirectorySeparatorChar
                 Dim roundedTOP = PCar.Location.Y
                 Dim KOTBH As Integer = roundedTOP - 33
                 Dim PX As Bitmap = New Bitmap(PCar.Image)
@@ -246,7 +247,7 @@ Public Class Form_A6Avant
                 ' The composite is written into the application's own files\HMICarD4 folder, so
                 ' the copy below carries it to the card. It is removed again only after a
                 ' successful export.
-                PResult.Image.Save(strPath & "\HMICarD4\68152.png", Drawing.Imaging.ImageFormat.Png)
+                PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68152.png"), Drawing.Imaging.ImageFormat.Png)
 
                 Dim targetDir As String = newFolder
 
@@ -255,8 +256,6 @@ Public Class Form_A6Avant
                 Next foundFile
 
                 Try
-                    ' The folder names are appended without a separator. For a drive root such as
-                    ' E:\, SelectedPath already ends in a backslash.
                     CopyDirectoryContents(strPath & "\_screens", targetDir & "_screens")
                     ProgressBar1.Value += (100 / d - 0.5).ToString("00")
                     CopyDirectoryContents(strPath & "\_utils", targetDir & "_utils")

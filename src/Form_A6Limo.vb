@@ -268,6 +268,7 @@ Public Class Form_A6Limo
             If .ShowDialog() = DialogResult.OK Then
 
                 Dim folder As String = fbd.SelectedPath
+                If Not folder.EndsWith(IO.Path.DirectorySeparatorChar) Then folder &= IO.Path.DirectorySeparatorChar
 
                 ' 2. Fahrzeug speichern
 
@@ -339,7 +340,7 @@ Public Class Form_A6Limo
                 Dim startingPathImage As String = Application.StartupPath & "\files"
                 ' The composed PNG is written into files\HMICarD4 so that the HMICarD4 copy below
                 ' carries it to the card.
-                PResult.Image.Save(startingPathImage & "\HMICarD4\68153.png", ImageFormat.Png)
+                PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68153.png"), ImageFormat.Png)
 
                 ' 3. Jetzt geht es mit meinem Beispielskript weiter.
                 ' Das Bild im HMICar-Ordner dann in andere VAG-Dateien einfügen

@@ -243,6 +243,7 @@ Public Class Form_Q5
             ' Cancel leaves the card and the source folder untouched.
             If (.ShowDialog = Windows.Forms.DialogResult.OK) Then
                 Dim Zielpfad As String = fbd.SelectedPath 'für SD Karte
+                If Not Zielpfad.EndsWith(IO.Path.DirectorySeparatorChar) Then Zielpfad &= IO.Path.DirectorySeparatorChar
 
                 Dim Quellpfad As String = Application.StartupPath & "\files"
                 Dim DeleteFile As String
@@ -307,7 +308,7 @@ Public Class Form_Q5
 
                 PResult.Image = bmpNew
                 'File Export Machun
-                PResult.Image.Save(Quellpfad & "\HMICarD4\68159.png", Imaging.ImageFormat.Png)
+                PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68159.png"), Imaging.ImageFormat.Png)
 
                 Dim MyPath As String = Zielpfad 'für SD Karte
 
