@@ -145,7 +145,7 @@ Public Class CarFormTests
     Private Shared Function Export(form As Form, card As String) As String
         Ui.Choose(card)
         Dim message = Ui.Confirm()
-        Ui.Part(Of Control)(form, "BtnExport").GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ui.Part(Of Control)(form, "BtnExport"), {EventArgs.Empty})
+        Ui.RaiseClick(Ui.Part(Of Control)(form, "BtnExport"))
         Return message()
     End Function
 

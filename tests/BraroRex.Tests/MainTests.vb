@@ -64,8 +64,7 @@ Public Class MainTests
                    Dim dialog = CType(Ui.Open("Form_Lizenz"), Form_Lizenz)
                    dialog.activkey.Text = key
                    Dim shown = Ui.Confirm()
-                   ' The flat button has no PerformClick: raise its Click as a mouse click does.
-                   GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.OKBtn, {EventArgs.Empty})
+                   Ui.RaiseClick(dialog.OKBtn)
                    Assert.Equal(message, shown())
                    Assert.False(File.Exists("license.bin"))
                    AssertDemo(Global.BraroRex.My.MyProject.Forms.Main)

@@ -47,6 +47,11 @@ Friend Module Ui
         Return form
     End Function
 
+    ''' <summary>Raises a control's Click as a mouse click does, for controls without PerformClick.</summary>
+    Sub RaiseClick(target As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
+    End Sub
+
     Function Part(Of T As Control)(form As Control, name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function
