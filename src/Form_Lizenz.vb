@@ -8,7 +8,7 @@ Public Class Form_Lizenz
     Dim myFileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
     Private Sub Form7_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim nics() As NetworkInterface
-        nics = NetworkInterface.GetAllNetworkInterfaces
+        nics = NetworkInterface.GetAllNetworkInterfaces.OrderBy(Function(nic) nic.NetworkInterfaceType = NetworkInterfaceType.Loopback).ToArray
         appkey.Text = nics(0).GetPhysicalAddress().ToString
 
     End Sub

@@ -11,7 +11,7 @@ Public Class Main
         ' A full version bought earlier: Form_Lizenz wrote its activation key to license.bin.
         Dim licfilename = "license.bin"
         If File.Exists(licfilename) Then
-            Dim nics() As NetworkInterface = NetworkInterface.GetAllNetworkInterfaces
+            Dim nics() As NetworkInterface = NetworkInterface.GetAllNetworkInterfaces.OrderBy(Function(nic) nic.NetworkInterfaceType = NetworkInterfaceType.Loopback).ToArray
             Dim lickey As String = Form_Lizenz.AES_Encrypt(nics(0).GetPhysicalAddress().ToString, "")
             If File.ReadAllText(licfilename).Equals(lickey) Then
                 btn_a4cabrio.Enabled = True

@@ -72,4 +72,34 @@ Public Class MainTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub LicenceDialogShowsThisMachinesAdapterAndCopiesItOnDoubleClick()
+        Ui.Run(Sub()
+                   CType(Ui.Open("Main"), Main).btn_lizenz.PerformClick()
+                   Dim dialog = Global.BraroRex.My.MyProject.Forms.Form_Lizenz
+                   Dim key = dialog.appkey.Text
+                   Assert.NotEmpty(key)
+                   Assert.Contains(key, Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces.Select(Function(nic) nic.GetPhysicalAddress().ToString))
+                   Clipboard.Clear()
+                   Dim shown = Ui.Confirm()
+                   Ui.RaiseClick(dialog.appkey, "OnDoubleClick")
+                   Assert.Equal("Der Application-Key wurde in die Zwischenablage kopiert. Einfügen mit STRG+V.", shown())
+                   Assert.Equal(key, Clipboard.GetText())
+                   dialog.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LicenceDialogCancelLeavesTheDemo()
+        Ui.Run(Sub()
+                   Dim main = CType(Ui.Open("Main"), Main)
+                   main.btn_lizenz.PerformClick()
+                   Dim dialog = Global.BraroRex.My.MyProject.Forms.Form_Lizenz
+                   dialog.CancelBtn.PerformClick()
+                   Assert.False(dialog.Visible)
+                   AssertDemo(main)
+                   dialog.Close()
+               End Sub)
+    End Sub
+
 End Class

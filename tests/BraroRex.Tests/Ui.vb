@@ -47,9 +47,9 @@ Friend Module Ui
         Return form
     End Function
 
-    ''' <summary>Raises a control's Click as a mouse click does, for controls without PerformClick.</summary>
-    Sub RaiseClick(target As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
+    ''' <summary>Raises a control's Click (or, with "OnDoubleClick", DoubleClick) as the mouse does, for controls without PerformClick.</summary>
+    Sub RaiseClick(target As Control, Optional handler As String = "OnClick")
+        GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
     End Sub
 
     Function Part(Of T As Control)(form As Control, name As String) As T
