@@ -170,6 +170,10 @@ Public Class FormA4Limo
             ' The body is drawn last so it lies over shadow, tyres and rims.
             Picture.DrawImage(BG, New Point(0, 0))
         End Using
+        For Each Bild As Bitmap In {BG, G_Schatten, G_Vorn, G_Hinten, BFelge1, BFelge2}
+            Bild.Dispose()
+        Next
+        If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         PResult.Image = GG
 
 
@@ -205,6 +209,7 @@ Public Class FormA4Limo
 
             'falls ein gültiges Foto ausgewählt wurde
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Dim previousRim As Image = PicCopy
                 'Image aus dem Foto erstellen
                 PicCopy = Image.FromFile(.FileName)
 
@@ -213,6 +218,7 @@ Public Class FormA4Limo
                 ' Both rims share one image instance. Image.FromFile keeps the chosen file locked
                 ' while the image is in use.
                 PFelge2.Image = PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
             End If
 
             .Dispose()
@@ -308,6 +314,10 @@ Public Class FormA4Limo
                     Picture.DrawImage(BG, New Point(0, 0))
                 End Using
 
+                For Each Bild As Bitmap In {BG, G_Schatten, G_Vorn, G_Hinten, BFelge1, BFelge2}
+                    Bild.Dispose()
+                Next
+                If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 PResult.Image = GG
 
                 ' 68158.png im Verzeichnis "HMICarD4" ablegen
@@ -318,6 +328,7 @@ Public Class FormA4Limo
                 Dim Zielpfad As String = mySelectedPath
 
                 ' Anzahl Datein im Quellverzeichnis (source) ermitteln
+                d = 0
                 For Each File In System.IO.Directory.GetFiles(readFilePath2, "*.*")
                     d = d + 1
                 Next

@@ -191,6 +191,10 @@ Public Class Form_A4Allroad
             pic.DrawImage(imgCar, New Point(0, 0))
         End Using
 
+        For Each Bild As Bitmap In {imgCar, imgCarSchatten, imgReifen1, imgReifen2, imgFelge1, imgFelge2}
+            Bild.Dispose()
+        Next
+        If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         PResult.Image = imgResult
 
         With SaveFileDialog1
@@ -225,12 +229,14 @@ Public Class Form_A4Allroad
             .Title = "Felgen importieren - GALRAVIO-Cardesigner"
 
             If (.ShowDialog() = DialogResult.OK) Then
+                Dim previousRim As Image = PicCopy
                 ' GDI+ keeps the file open while this image lives. Both rims share this one Image
                 ' object.
                 PicCopy = Bitmap.FromFile(OF1.FileName)
 
                 PFelge1.Image = PicCopy
                 PFelge2.Image = PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
             End If
 
             .Dispose()
@@ -327,6 +333,10 @@ Public Class Form_A4Allroad
                     pic.DrawImage(imgCar, New Point(0, 0))
                 End Using
 
+                For Each Bild As Bitmap In {imgCar, imgCarSchatten, imgReifen1, imgReifen2, imgFelge1, imgFelge2}
+                    Bild.Dispose()
+                Next
+                If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 PResult.Image = imgResult
 
                 ' Pfade erzeugen       
@@ -338,6 +348,7 @@ Public Class Form_A4Allroad
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68167.png"), ImageFormat.Png)
 
                 ' Anzahl Objekte zählen
+                d = 0
                 For Each foundFile As String In Directory.GetFiles(filesPath, "*.*")
                     d += 1
                 Next

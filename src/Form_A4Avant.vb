@@ -208,6 +208,10 @@ Public Class Form_A4Avant
 
         End Using
 
+        For Each Bild As Bitmap In {PWagen, PWagenSchatten, PReifen1, PReifen2, PFelge1, PFelge2}
+            Bild.Dispose()
+        Next
+        If Me.PResult.Image IsNot Nothing Then Me.PResult.Image.Dispose()
         'Bild
         Me.PResult.Image = PResult
 
@@ -243,12 +247,14 @@ Public Class Form_A4Avant
             .Title = "Felgen importieren - GALRAVIO-Cardesigner"
 
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
+                Dim previousRim As Image = Me.PicCopy
                 ' Image.FromFile keeps the PNG file locked while the image is in use.
                 Me.PicCopy = System.Drawing.Image.FromFile(.FileName)
                 ' Both rims share one image instance. StretchImage scales it into the current rim
                 ' size.
                 Me.PFelge1.Image = Me.PicCopy
                 Me.PFelge2.Image = Me.PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
             End If
 
             .Dispose()
@@ -343,6 +349,10 @@ Public Class Form_A4Avant
 
                 End Using
 
+                For Each Bild As Bitmap In {PWagen, PWagenSchatten, PReifen1, PReifen2, PFelge1, PFelge2}
+                    Bild.Dispose()
+                Next
+                If Me.PResult.Image IsNot Nothing Then Me.PResult.Image.Dispose()
                 ' The composite is written into files\HMICarD4 so the folder copy below takes it
                 ' along. It is deleted again only after the copy succeeds, so after an error it
                 ' stays there.
@@ -359,6 +369,7 @@ Public Class Form_A4Avant
                 MyDir = Laufwerk
 
                 'ANZAHL FILES ZÄHLEN
+                d = 0
                 For Each file As String In Directory.GetFiles(myfolder, "*.*")
                     ' Counts only the top-level files of the files folder, not those in its
                     ' subfolders.

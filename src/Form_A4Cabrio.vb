@@ -162,6 +162,10 @@ Public Class Form_A4Cabrio
             graphics.DrawImage(Bild1, New Point(0, 0))
         End Using
 
+        For Each Bild As Bitmap In {Bild1, Bild5, Bild6, Bild7, felge1, felge2}
+            Bild.Dispose()
+        Next
+        If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         PResult.Image = ResultBild
         '************************** Bild speichern **************************
         With Me.SaveFileDialog1
@@ -193,11 +197,13 @@ Public Class Form_A4Cabrio
             .FilterIndex = 1                'Filterbezeichnung
             .Title = "Felgen importieren - GALRAVIO-Cardesigner"
             If .ShowDialog = DialogResult.OK Then
+                Dim previousRim As Image = PicCopy
                 ' The same Image instance is shared by both rims. Image.FromFile keeps the file
                 ' open while the image is in use.
                 PicCopy = Image.FromFile(.FileName)
                 PFelge1.Image = PicCopy
                 PFelge2.Image = PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
             End If
             .Dispose()
         End With
@@ -281,6 +287,10 @@ Public Class Form_A4Cabrio
                     graphics.DrawImage(Bild1, New Point(0, 0))
                 End Using
 
+                For Each Bild As Bitmap In {Bild1, Bild5, Bild6, Bild7, felge1, felge2}
+                    Bild.Dispose()
+                Next
+                If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 PResult.Image = ResultBild
 
                 Dim files As String = Application.StartupPath + "\files"
@@ -297,6 +307,7 @@ Public Class Form_A4Cabrio
                 Dim path As String
 
                 'count Files
+                d = 0
                 For Each path In Files1
                     d = d + 1
                 Next

@@ -175,6 +175,10 @@ Public Class Form_A5
 
         End Using
 
+        For Each Bild As Bitmap In {kopie, wheelsmokeva, reifen1, reifen2, felge1, felge2}
+            Bild.Dispose()
+        Next
+        If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         ' The composite is stored before the dialog opens, so cancelling the dialog still replaces
         ' the previous result.
         PResult.Image = zf
@@ -208,12 +212,14 @@ Public Class Form_A5
 
             If (.ShowDialog() = DialogResult.OK) Then
 
+                Dim previousRim As Image = PicCopy
                 ' Both rim boxes share one image, and it is stretched to the current rim size.
                 ' Image.FromFile keeps the file open while the image is in use.
                 PicCopy = Image.FromFile(filedialog.FileName)
 
                 PFelge1.Image = PicCopy
                 PFelge2.Image = PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
 
             End If
 
@@ -309,6 +315,10 @@ Public Class Form_A5
 
                 End Using
 
+                For Each Bild As Bitmap In {kopie, wheelsmokeva, reifen1, reifen2, felge1, felge2}
+                    Bild.Dispose()
+                Next
+                If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 PResult.Image = zf
 
                 Dim imagefile As String = Application.StartupPath & "\files"
@@ -318,6 +328,7 @@ Public Class Form_A5
 
                 Dim B As String = targetFolder
 
+                d = 0
                 For Each filePath As String In Directory.GetFiles(imagefile, "*.*")
 
                     d += 1

@@ -197,6 +197,10 @@ Public Class Form_A6Allroad
 
         End Using
 
+        For Each Bild As Bitmap In {sourceCarBitmap, sourceCarSchattenBitmap, sourceReifenBitmap, sourceReifenBitmap2, sourceFelgeBitmap1, sourceFelgeBitmap2}
+            Bild.Dispose()
+        Next
+        If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         PResult.Image = coverBitmap
 
         With SaveFileDialog1
@@ -229,12 +233,14 @@ Public Class Form_A6Allroad
 
             If .ShowDialog() = DialogResult.OK Then
 
+                Dim previousRim As Image = PicCopy
                 ' Image.FromFile keeps the file open while the image is in use. Both rims share
                 ' this one instance, and StretchImage scales it to the rim size.
                 PicCopy = Image.FromFile(.FileName)
 
                 PFelge1.Image = PicCopy
                 PFelge2.Image = PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
             End If
 
             .Dispose()
@@ -324,6 +330,10 @@ Public Class Form_A6Allroad
 
                 End Using
 
+                For Each Bild As Bitmap In {sourceCarBitmap, sourceCarSchattenBitmap, sourceReifenBitmap, sourceReifenBitmap2, sourceFelgeBitmap1, sourceFelgeBitmap2}
+                    Bild.Dispose()
+                Next
+                If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 PResult.Image = coverBitmap
 
                 Dim appPath = Application.StartupPath & "\files"
@@ -334,6 +344,7 @@ Public Class Form_A6Allroad
 
                 Dim destPath = selectedFolderPath
 
+                d = 0
                 For Each file As String In System.IO.Directory.GetFiles(appPath, "*.*")
                     d = d + 1
                 Next

@@ -147,6 +147,10 @@ Public Class Form_A6Avant
             g.DrawImage(PX, New Point(0, 0))
         End Using
 
+        For Each Bild As Bitmap In {PX, PS, R1, R2, F1, F2}
+            Bild.Dispose()
+        Next
+        If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         PResult.Image = PZ
 
         With SaveFileDialog1
@@ -175,11 +179,13 @@ Public Class Form_A6Avant
             .Title = "Felgen importieren - GALRAVIO-Cardesigner"
 
             If .ShowDialog() = DialogResult.OK Then
+                Dim previousRim As Image = PicCopy
                 ' Image.FromFile keeps the file open for as long as the image is in use. Both rim
                 ' boxes share this one Image instance.
                 PicCopy = Image.FromFile(.FileName)
                 PFelge1.Image = PicCopy
                 PFelge2.Image = PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
             End If
             .Dispose()
         End With
@@ -242,6 +248,10 @@ Public Class Form_A6Avant
                     g.DrawImage(F2, F2x, F2y - KOTBH, PFelge2.Size.Width, PFelge2.Size.Height)
                     g.DrawImage(PX, New Point(0, 0))
                 End Using
+                For Each Bild As Bitmap In {PX, PS, R1, R2, F1, F2}
+                    Bild.Dispose()
+                Next
+                If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 PResult.Image = PZ
                 Dim strPath As String = Application.StartupPath & "\files"
                 ' The composite is written into the application's own files\HMICarD4 folder, so
@@ -251,6 +261,7 @@ Public Class Form_A6Avant
 
                 Dim targetDir As String = newFolder
 
+                d = 0
                 For Each foundFile In IO.Directory.GetFiles(strPath, "*.*")
                     d += 1
                 Next foundFile

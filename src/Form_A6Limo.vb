@@ -193,6 +193,10 @@ Public Class Form_A6Limo
             canvas.DrawImage(bit1, New Point(0, 0)) 'x,y
         End Using
 
+        For Each Bild As Bitmap In {bit1, bit5, bit2, bit3, bit6, bit7}
+            Bild.Dispose()
+        Next
+        If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         ' Bild anzeigen
         PResult.Image = bit0
 
@@ -229,9 +233,11 @@ Public Class Form_A6Limo
 
             If .ShowDialog() = DialogResult.OK Then
 
+                Dim previousRim As Image = PicCopy
                 PicCopy = Image.FromFile(.FileName)
                 PFelge1.Image = PicCopy
                 PFelge2.Image = PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
             End If
             .Dispose()
         End With
@@ -333,6 +339,10 @@ Public Class Form_A6Limo
                     canvas.DrawImage(bit1, New Point(0, 0)) 'x,y
                 End Using
 
+                For Each Bild As Bitmap In {bit1, bit5, bit2, bit3, bit6, bit7}
+                    Bild.Dispose()
+                Next
+                If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 ' Bild anzeigen
                 PResult.Image = bit0
 
@@ -349,6 +359,7 @@ Public Class Form_A6Limo
                 Dim tonimagefolder As String = folder 'Der Ordner, welchen die SD-Karte später symbolisieren muss.
 
                 ' Only top-level files are counted; subfolders are not.
+                d = 0
                 For Each file As String In Directory.GetFiles(startingPathImage, "*.*")
                     d = d + 1
 

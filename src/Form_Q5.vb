@@ -179,6 +179,10 @@ Public Class Form_Q5
             End If
         End Try
 
+        For Each Bild As Bitmap In {bmpAuto, bmpAutoSchatt, bmpReifenVa, bmpReifenHa, bmpFelgeVa, bmpFelgeHa}
+            Bild.Dispose()
+        Next
+        If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         PResult.Image = bmpNew
 
         With SaveFileDialog1
@@ -212,10 +216,12 @@ Public Class Form_Q5
             .Title = "Felgen importieren - GALRAVIO-Cardesigner" 'Windowstitel
 
             If (.ShowDialog = Windows.Forms.DialogResult.OK) Then
+                Dim previousRim As Image = PicCopy
                 PicCopy = Image.FromFile(.FileName)
                 ' Both rims share one Image instance.
                 PFelge1.Image = PicCopy
                 PFelge2.Image = PicCopy
+                If previousRim IsNot Nothing Then previousRim.Dispose()
             End If
             .Dispose()
 
@@ -306,6 +312,10 @@ Public Class Form_Q5
                     End If
                 End Try
 
+                For Each Bild As Bitmap In {bmpAuto, bmpAutoSchatt, bmpReifenVa, bmpReifenHa, bmpFelgeVa, bmpFelgeHa}
+                    Bild.Dispose()
+                Next
+                If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 PResult.Image = bmpNew
                 'File Export Machun
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68159.png"), Imaging.ImageFormat.Png)
@@ -313,8 +323,8 @@ Public Class Form_Q5
                 Dim MyPath As String = Zielpfad 'für SD Karte
 
                 'File Counter - nicht entfernen
+                d = 0
                 For Each Datei In Directory.GetFiles(Quellpfad, "*.*")
-                    ' d is a field, so the count adds to the value left by earlier exports.
                     d = (d + 1)
                 Next Datei
 
