@@ -61,13 +61,14 @@ Public Class MainTests
     <InlineData("0123456789abcdef", "Der Activation-Key ist fehlerhaft!")>
     Public Sub LicenceDialogRefusesAnEmptyOrWrongKey(key As String, message As String)
         Ui.Run(Sub()
+                   Dim main = CType(Ui.Open("Main"), Main)
                    Dim dialog = CType(Ui.Open("Form_Lizenz"), Form_Lizenz)
                    dialog.activkey.Text = key
                    Dim shown = Ui.Confirm()
                    Ui.RaiseClick(dialog.OKBtn)
                    Assert.Equal(message, shown())
                    Assert.False(File.Exists("license.bin"))
-                   AssertDemo(Global.BraroRex.My.MyProject.Forms.Main)
+                   AssertDemo(main)
                    dialog.Close()
                End Sub)
     End Sub
