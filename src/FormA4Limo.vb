@@ -6,12 +6,12 @@ Public Class FormA4Limo
 
     Private d As Integer
 
-    Private Sub Form2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormA4Limo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Main.IsAccessible = True
         Me.Hide()
     End Sub
 
-    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormA4Limo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' An alpha of 30 gives a faint light backdrop behind the car on the black form.
         Panel2.BackColor = Color.FromArgb(30, 255, 255, 255)
         Text = "GALRAVIO-Cardesigner | Audi A4 (8K) Limousine"
@@ -26,7 +26,7 @@ Public Class FormA4Limo
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
         ' A smaller Top raises the car. Body and shadow must move together, or the shadow drifts
         ' off the body in the saved picture.
         PCar.Top = PCar.Top - 2
@@ -45,7 +45,7 @@ Public Class FormA4Limo
         Me.Refresh()
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
         PCar.Top = PCar.Top + 2
         PCarSchatten.Top = PCarSchatten.Top + 2
         BtnHoch.Enabled = True
@@ -60,7 +60,7 @@ Public Class FormA4Limo
         Me.Refresh()
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(sender As Object, e As EventArgs) Handles Btn18.Click
         ' Each size step grows the rim by 2 px and moves it up and left by 1 px, keeping its
         ' centre fixed. For example, 43 x 40 at 76,136 and 45 x 42 at 75,135 both centre on
         ' 97.5,156.
@@ -71,7 +71,7 @@ Public Class FormA4Limo
         Me.Refresh()
     End Sub
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(sender As Object, e As EventArgs) Handles Btn19.Click
         PFelge1.Size = New System.Drawing.Size(45, 42)
         PFelge1.Location = New System.Drawing.Point(75, 135)
         PFelge2.Size = New System.Drawing.Size(45, 42)
@@ -79,7 +79,7 @@ Public Class FormA4Limo
         Me.Refresh()
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(sender As Object, e As EventArgs) Handles Btn20.Click
         PFelge1.Size = New System.Drawing.Size(47, 44)
         PFelge1.Location = New System.Drawing.Point(74, 134)
         PFelge2.Size = New System.Drawing.Size(47, 44)
@@ -87,7 +87,7 @@ Public Class FormA4Limo
         Me.Refresh()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(sender As Object, e As EventArgs) Handles Btn21.Click
         PFelge1.Size = New System.Drawing.Size(49, 46)
         PFelge1.Location = New System.Drawing.Point(73, 133)
         PFelge2.Size = New System.Drawing.Size(49, 46)
@@ -95,7 +95,7 @@ Public Class FormA4Limo
         Me.Refresh()
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
         Dim Y As Integer = PCar.Location.Y
         ' Platzhalter runs from 2 at the top setting (Y = 35) to 12 at the lowest (Y = 45).
         ' Subtracting it from the wheel offsets turns the on-screen drop of the body into an equal
@@ -194,7 +194,7 @@ Public Class FormA4Limo
         End With
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
         ' Import Funktion
         Dim objfrmimportpicture As New OpenFileDialog
         With objfrmimportpicture

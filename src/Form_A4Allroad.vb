@@ -10,12 +10,12 @@ Public Class Form_A4Allroad
 
     Private Property PicCopy As Image
 
-    Private Sub Form5_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_A4Allroad_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Main.IsAccessible = True
         Me.Hide()
     End Sub
 
-    Private Sub Form5_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form_A4Allroad_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Alpha 30 of 255 gives a faint white veil behind the picture.
         Panel2.BackColor = Color.FromArgb(30, 255, 255, 255)
@@ -37,7 +37,7 @@ Public Class Form_A4Allroad
     ''' Each click lifts car and shadow together by 2 px. Y runs from 31 (highest, start) to 41
     ''' (lowest), i.e. six positions.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
         PCar.Top = PCar.Top - 2
         PCarSchatten.Top = PCarSchatten.Top - 2
 
@@ -56,7 +56,7 @@ Public Class Form_A4Allroad
         Me.Refresh()
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
         PCar.Top = PCar.Top + 2
         PCarSchatten.Top = PCarSchatten.Top + 2
 
@@ -75,7 +75,7 @@ Public Class Form_A4Allroad
     End Sub
 
     ' Felgen 18"
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(sender As Object, e As EventArgs) Handles Btn18.Click
         PFelge1.Size = New Size(43, 40)
         PFelge1.Location = New Point(76, 136)
 
@@ -86,7 +86,7 @@ Public Class Form_A4Allroad
     End Sub
 
     ' Felgen 19"
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(sender As Object, e As EventArgs) Handles Btn19.Click
         PFelge1.Size = New Size(45, 42)
         PFelge1.Location = New Point(75, 135)
 
@@ -97,7 +97,7 @@ Public Class Form_A4Allroad
     End Sub
 
     ' Felgen 20"
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(sender As Object, e As EventArgs) Handles Btn20.Click
         PFelge1.Size = New Size(47, 44)
         PFelge1.Location = New Point(74, 134)
 
@@ -108,7 +108,7 @@ Public Class Form_A4Allroad
     End Sub
 
     ' Felgen 21"
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(sender As Object, e As EventArgs) Handles Btn21.Click
         PFelge1.Size = New Size(49, 46)
         PFelge1.Location = New Point(73, 133)
 
@@ -118,7 +118,7 @@ Public Class Form_A4Allroad
         Me.Refresh()
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
 
         ' Anpassung Reifen an Höhe des Fahrzeugs
         Dim yAxis As Point = PCar.Location
@@ -215,7 +215,7 @@ Public Class Form_A4Allroad
 
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
 
         Dim OF1 As New OpenFileDialog
 

@@ -10,7 +10,7 @@ Public Class Form_A4Avant
     Dim myFileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
 
     'BEIM SCHLIEßEN DER FORM
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_A4Avant_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         'ENABLE BB 
         Main.IsAccessible = True
@@ -21,7 +21,7 @@ Public Class Form_A4Avant
     End Sub
 
     'FORM LOAD
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form_A4Avant_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         'PANEL 2 TRANSPARENZ
         Panel2.BackColor = Color.FromArgb(30, 255, 255, 255)
@@ -41,7 +41,7 @@ Public Class Form_A4Avant
     End Sub
 
     'FAHRZEUG HÖHERLEGEN
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
 
         'POSITIONIEREN
         PCar.Top -= 2
@@ -66,7 +66,7 @@ Public Class Form_A4Avant
     End Sub
 
     'FAHRZEUG TIEFERLEGEN
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
 
         'POSITIONIEREN
         PCar.Top += 2
@@ -90,7 +90,7 @@ Public Class Form_A4Avant
     End Sub
 
     'FELGEN 18"
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(sender As Object, e As EventArgs) Handles Btn18.Click
 
         'FELGE FORMATIEREN
         PFelge1.Size = New Size(43, 40)
@@ -105,7 +105,7 @@ Public Class Form_A4Avant
     End Sub
 
     'FELGEN 19"
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(sender As Object, e As EventArgs) Handles Btn19.Click
 
         'FELGE FORMATIEREN
         PFelge1.Size = New Size(45, 42)
@@ -118,7 +118,7 @@ Public Class Form_A4Avant
     End Sub
 
     'FELGEN 20"
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(sender As Object, e As EventArgs) Handles Btn20.Click
 
         'FELGE FORMATIEREN
         PFelge1.Size = New Size(47, 44)
@@ -131,7 +131,7 @@ Public Class Form_A4Avant
     End Sub
 
     'FELGEN 21"
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(sender As Object, e As EventArgs) Handles Btn21.Click
 
         'FELGE FORMATIEREN
         PFelge1.Size = New Size(49, 46)
@@ -144,7 +144,7 @@ Public Class Form_A4Avant
     End Sub
 
     'ERGEBNIS AUF SPEICHERN
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
 
         Dim PWagen As Bitmap
         Dim AutoY As Integer = PCar.Location.Y
@@ -231,7 +231,7 @@ Public Class Form_A4Avant
     End Sub
 
     'ERGEBNIS AUF LADEN
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
 
         'Vars
         Dim loadFile As New OpenFileDialog()

@@ -3,14 +3,14 @@ Imports System.IO
 
 Public Class Form_A4Cabrio
 
-    Private Sub Form4_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_A4Cabrio_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Main.IsAccessible = True
         Me.Hide()
     End Sub
 
     Dim myFileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
 
-    Private Sub Form4_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form_A4Cabrio_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' An alpha of 30 gives a faint white backdrop behind the car.
         Me.Panel2.BackColor = Color.FromArgb(30, 255, 255, 255)
         Me.Text = "GALRAVIO-Cardesigner | Audi A4 (8K) Cabrio"
@@ -23,7 +23,7 @@ Public Class Form_A4Cabrio
         End If
 
     End Sub
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(sender As System.Object, e As System.EventArgs) Handles BtnHoch.Click
         ' The shadow is moved by the same amount so it stays under the car. Each click moves 2 px,
         ' so Y runs from 36 (highest) to 46 (lowest) in six steps.
         PCar.Top = PCar.Top - 2
@@ -44,7 +44,7 @@ Public Class Form_A4Cabrio
         Refresh()
     End Sub
 
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(sender As System.Object, e As System.EventArgs) Handles BtnRunter.Click
         PCar.Top = PCar.Top + 2
         PCarSchatten.Top = PCarSchatten.Top + 2
         BtnHoch.Enabled = True
@@ -60,7 +60,7 @@ Public Class Form_A4Cabrio
 
         Refresh()
     End Sub
-    Private Sub Button1_Click_1(sender As System.Object, e As System.EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(sender As System.Object, e As System.EventArgs) Handles Btn18.Click
         ' Each larger size grows by 2 px and moves up and left by 1 px, so the rim stays centred
         ' in the tyre. The width set here is what Save and Export use to choose their offsets.
         PFelge1.Size = New Size(43, 40)
@@ -71,7 +71,7 @@ Public Class Form_A4Cabrio
         Refresh()
 
     End Sub
-    Private Sub Button2_Click_1(sender As System.Object, e As System.EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(sender As System.Object, e As System.EventArgs) Handles Btn19.Click
         PFelge1.Size = New Size(45, 42)
         PFelge1.Location = New Point(76, 135)
 
@@ -81,21 +81,21 @@ Public Class Form_A4Cabrio
 
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn20.Click
         PFelge1.Size = New Size(47, 44)
         PFelge1.Location = New Point(75, 134)
         PFelge2.Size = New Size(47, 44)
         PFelge2.Location = New Point(312, 135)
         Refresh()
     End Sub
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn21.Click
         PFelge1.Size = New Size(49, 46)
         PFelge1.Location = New Point(74, 133)
         PFelge2.Size = New Size(49, 46)
         PFelge2.Location = New Point(311, 134)
         Refresh()
     End Sub
-    Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(sender As System.Object, e As System.EventArgs) Handles BtnSave.Click
         Dim autoY As Integer
         Dim temp As Point
         temp = PCar.Location
@@ -184,7 +184,7 @@ Public Class Form_A4Cabrio
 
     Private Property PicCopy As Image
     Private d As Integer
-    Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(sender As System.Object, e As System.EventArgs) Handles BtnOpen.Click
 
         Dim fileDiag As New OpenFileDialog
 

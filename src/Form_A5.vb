@@ -9,13 +9,13 @@ Public Class Form_A5
     Dim d As Integer
 
 
-    Private Sub Form6_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_A5_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Main.IsAccessible = True
 
         Me.Hide()
     End Sub
 
-    Private Sub Form6_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Form_A5_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' An alpha of 30 out of 255 gives the panel a faint white tint.
         Panel2.BackColor = Color.FromArgb(30, 255, 255, 255)
         Me.Text = "GALRAVIO-Cardesigner" + " | Audi " + "A5 (8F) Coupé"
@@ -28,7 +28,7 @@ Public Class Form_A5
         End If
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
         PCar.Top = PCar.Top - 2
         PCarSchatten.Top = PCarSchatten.Top - 2
 
@@ -47,7 +47,7 @@ Public Class Form_A5
         Refresh()
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
         PCar.Top = PCar.Top + 2
         PCarSchatten.Top = PCarSchatten.Top + 2
 
@@ -65,7 +65,7 @@ Public Class Form_A5
         Refresh()
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(sender As Object, e As EventArgs) Handles Btn18.Click
         PFelge1.Size = New Size(43, 40)
         PFelge1.Location = New Point(76, 136)
         PFelge2.Size = New Size(43, 40)
@@ -74,7 +74,7 @@ Public Class Form_A5
         Refresh()
     End Sub
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(sender As Object, e As EventArgs) Handles Btn19.Click
         PFelge1.Size = New Size(45, 42)
         PFelge1.Location = New Point(75, 135)
         PFelge2.Size = New Size(45, 42)
@@ -83,7 +83,7 @@ Public Class Form_A5
         Refresh()
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(sender As Object, e As EventArgs) Handles Btn20.Click
         PFelge1.Size = New Size(47, 44)
         PFelge1.Location = New Point(74, 134)
         PFelge2.Size = New Size(47, 44)
@@ -91,7 +91,7 @@ Public Class Form_A5
         Refresh()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(sender As Object, e As EventArgs) Handles Btn21.Click
         PFelge1.Size = New Size(49, 46)
         PFelge1.Location = New Point(73, 133)
         PFelge2.Size = New Size(49, 46)
@@ -99,7 +99,7 @@ Public Class Form_A5
         Refresh()
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
         Dim kopie As Bitmap
 
         Dim difY = PCar.Location
@@ -198,7 +198,7 @@ Public Class Form_A5
 
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
         Dim filedialog As New OpenFileDialog()
 
         With filedialog

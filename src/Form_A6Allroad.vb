@@ -15,14 +15,14 @@ Public Class Form_A6Allroad
     Private myFileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath())
 
     'Form closed
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_A6Allroad_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         Main.IsAccessible = True
         Me.Hide()
     End Sub
 
     'Form load
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form_A6Allroad_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Alpha 30 of 255 gives a faint white backdrop behind the car.
         Panel2.BackColor = Color.FromArgb(30, Color.White)
@@ -38,7 +38,7 @@ Public Class Form_A6Allroad
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
         ' The shadow moves together with the body. The buttons are disabled only at exactly 33
         ' (top) or 43 (bottom), so every step must stay 2 px to hit those values.
         PCar.Top = PCar.Top - 2
@@ -60,7 +60,7 @@ Public Class Form_A6Allroad
         Me.Refresh()
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
         PCar.Top = PCar.Top + 2
 
         PCarSchatten.Top = PCarSchatten.Top + 2
@@ -79,7 +79,7 @@ Public Class Form_A6Allroad
         Me.Refresh()
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(sender As Object, e As EventArgs) Handles Btn18.Click
 
         ' Each inch adds 2 px to the rim and moves it 1 px up and left, so its centre stays put.
         ' 43 x 40 at 77,136 and 45 x 42 at 76,135 both centre on 98.5,156. These widths must match
@@ -93,7 +93,7 @@ Public Class Form_A6Allroad
         Me.Refresh()
     End Sub
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(sender As Object, e As EventArgs) Handles Btn19.Click
 
         PFelge1.Size = New Size(45, 42)
         PFelge1.Location = New Point(76, 135)
@@ -105,7 +105,7 @@ Public Class Form_A6Allroad
         Me.Refresh()
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(sender As Object, e As EventArgs) Handles Btn20.Click
         PFelge1.Size = New Size(47, 44)
         PFelge1.Location = New Point(75, 134)
 
@@ -116,7 +116,7 @@ Public Class Form_A6Allroad
         Me.Refresh()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(sender As Object, e As EventArgs) Handles Btn21.Click
         PFelge1.Size = New Size(49, 46)
         PFelge1.Location = New Point(74, 133)
 
@@ -128,7 +128,7 @@ Public Class Form_A6Allroad
     End Sub
 
     'Export Vorschau 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
 
         ' The body is always drawn at 0,0, so ride height is shown by shifting the tyres and rims
         ' up by deltaY instead. PCar.Top runs from 33 to 43 in steps of 2. At Y = 39, deltaY = 6
@@ -219,7 +219,7 @@ Public Class Form_A6Allroad
     End Sub
 
     'Felgen importieren 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
         Dim OpenFileDialog4 As New OpenFileDialog
 
         With OpenFileDialog4

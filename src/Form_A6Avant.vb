@@ -7,12 +7,12 @@ Public Class Form_A6Avant
     Private d As Integer
     Private myFileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
 
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_A6Avant_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         My.Forms.Main.IsAccessible = True
         Me.Hide()
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form_A6Avant_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Panel2.BackColor = Color.FromArgb(30, 255, 255, 255)
         Me.Text = "GALRAVIO-Cardesigner | Audi A6 (4G) Avant"
         copyright.Text = "© 2023 WelreRia.com | V" & myFileVersionInfo.FileVersion
@@ -30,7 +30,7 @@ Public Class Form_A6Avant
     ''' five lowering steps. The wheels stay where they are, so moving the body changes the ride
     ''' height.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
         PCar.Top = PCar.Top - 2
         PCarSchatten.Top = PCarSchatten.Top - 2
         BtnHoch.Enabled = True
@@ -45,7 +45,7 @@ Public Class Form_A6Avant
         Refresh()
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
         PCar.Top = PCar.Top + 2
         PCarSchatten.Top = PCarSchatten.Top + 2
         BtnHoch.Enabled = True
@@ -66,7 +66,7 @@ Public Class Form_A6Avant
     ''' put. For example, 18" is 43x40 at (77,136) and 19" is 45x42 at (76,135); both have their
     ''' centre at (98.5,156).
     ''' </summary>
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(sender As Object, e As EventArgs) Handles Btn18.Click
         PFelge1.Size = New System.Drawing.Size(43, 40)
         PFelge1.Location = New Point(77, 136)
         PFelge2.Size = New System.Drawing.Size(43, 40)
@@ -74,7 +74,7 @@ Public Class Form_A6Avant
         Refresh()
     End Sub
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(sender As Object, e As EventArgs) Handles Btn19.Click
         PFelge1.Size = New System.Drawing.Size(45, 42)
         PFelge1.Location = New Point(76, 135)
         PFelge2.Size = New System.Drawing.Size(45, 42)
@@ -82,7 +82,7 @@ Public Class Form_A6Avant
         Refresh()
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(sender As Object, e As EventArgs) Handles Btn20.Click
         PFelge1.Size = New System.Drawing.Size(47, 44)
         PFelge1.Location = New Point(75, 134)
         PFelge2.Size = New System.Drawing.Size(47, 44)
@@ -90,7 +90,7 @@ Public Class Form_A6Avant
         Refresh()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(sender As Object, e As EventArgs) Handles Btn21.Click
         PFelge1.Size = New System.Drawing.Size(49, 46)
         PFelge1.Location = New Point(74, 133)
         PFelge2.Size = New System.Drawing.Size(49, 46)
@@ -98,7 +98,7 @@ Public Class Form_A6Avant
         Refresh()
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
         ' KOTBH is how far the body has been lowered from Y = 33, from 0 to 10. The composite
         ' draws the body at (0,0), so the tyres and rims are drawn KOTBH higher instead. For
         ' example, Top = 37 gives KOTBH = 4, and the tyres are drawn at y = 93.
@@ -167,7 +167,7 @@ Public Class Form_A6Avant
         End With
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
         Dim OD As OpenFileDialog = New OpenFileDialog()
         With OD
             .RestoreDirectory = True

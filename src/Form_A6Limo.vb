@@ -13,14 +13,14 @@ Public Class Form_A6Limo
     Private d As Integer
     Private myFileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
 
-    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub Form_A6Limo_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         Main.IsAccessible = True
         Me.Hide()
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form_A6Limo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Transparente Panels ermöglichen
         Panel2.BackColor = Color.FromArgb(30, 255, 255, 255)
@@ -38,7 +38,7 @@ Public Class Form_A6Limo
     ''' Each click moves the car and its shadow together by 2 px. From the start at 35 the reachable
     ''' positions are 35, 37, ..., 45, so the checks at 35 and 45 are hit exactly.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHoch.Click
 
         ' Auto höherlegen
         PCar.Top = PCar.Top - 2
@@ -57,7 +57,7 @@ Public Class Form_A6Limo
         Refresh()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnRunter.Click
 
         ' Auto runterlegen
         PCar.Top = PCar.Top + 2
@@ -81,7 +81,7 @@ Public Class Form_A6Limo
     ''' For example, 18" is 43 px wide at X 77 and 19" is 45 px wide at X 76; both are centred at
     ''' 98.5.
     ''' </summary>
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn18.Click
 
         ' Felgen 18"
         PFelge1.Size = New Size(43, 40)
@@ -91,7 +91,7 @@ Public Class Form_A6Limo
         Refresh()
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn19.Click
 
         ' Felgen 19"
         PFelge1.Size = New Size(45, 42)
@@ -101,7 +101,7 @@ Public Class Form_A6Limo
         Refresh()
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn20.Click
 
         ' Felgen 20"
         PFelge1.Size = New Size(47, 44)
@@ -111,7 +111,7 @@ Public Class Form_A6Limo
         Refresh()
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn21.Click
 
         ' Felgen 21"
         PFelge1.Size = New Size(49, 46)
@@ -121,7 +121,7 @@ Public Class Form_A6Limo
         Refresh()
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSave.Click
 
         ' Offset zur Höhe des Fahrzeugs berechnen, sodass Schatten und Reifen immer passend dazu
         Dim ycar As Integer
@@ -217,7 +217,7 @@ Public Class Form_A6Limo
         End With
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpen.Click
 
         ' Felgenbild einfügen
         Dim myFile As New OpenFileDialog

@@ -17,13 +17,13 @@ Public Class Form_Q5
     'Versionsnummer:
     Dim myFileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Windows.Forms.Application.ExecutablePath)
 
-    Private Sub Form8_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_Q5_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Main.IsAccessible = True
         Me.Hide()
         'move or hide window, so you don't need to set me.visible to false
     End Sub
 
-    Private Sub Form8_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Form_Q5_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Alpha 30 of 255 gives a faint white panel behind the buttons.
         Panel2.BackColor = Color.FromArgb(30, 255, 255, 255) 'für TRansparente Buttons
         Me.Text = "GALRAVIO-Cardesigner | Audi Q5 (8R) SUV" 'Titel und Fahrzeug
@@ -35,7 +35,7 @@ Public Class Form_Q5
         End If
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
+    Private Sub BtnHoch_Click(sender As Object, e As EventArgs) Handles BtnHoch.Click
         ' Car and shadow always move together by 2 px so the composite stays aligned. The limits
         ' 36 and 46 are checked by exact equality. With a step that does not divide the 36 to 46
         ' range, the buttons would never be disabled.
@@ -54,7 +54,7 @@ Public Class Form_Q5
         Me.Refresh()
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
+    Private Sub BtnRunter_Click(sender As Object, e As EventArgs) Handles BtnRunter.Click
         PCar.Top = PCar.Top + 2
         PCarSchatten.Top = PCarSchatten.Top + 2
         BtnHoch.Enabled = True
@@ -70,7 +70,7 @@ Public Class Form_Q5
         Me.Refresh()
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Btn18.Click
+    Private Sub Btn18_Click(sender As Object, e As EventArgs) Handles Btn18.Click
         ' Each larger size grows by 2 px and moves up-left by 1 px, so the rim centre stays fixed.
         ' BtnSave and BtnExport pick their picture positions from the width set here.
         PFelge1.Size = New Size(43, 40)
@@ -80,7 +80,7 @@ Public Class Form_Q5
         Me.Refresh()
     End Sub
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Btn19.Click
+    Private Sub Btn19_Click(sender As Object, e As EventArgs) Handles Btn19.Click
         PFelge1.Size = New Size(45, 42)
         PFelge1.Location = New Point(93, 135)
         PFelge2.Size = New Size(45, 42)
@@ -88,7 +88,7 @@ Public Class Form_Q5
         Me.Refresh()
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Btn20.Click
+    Private Sub Btn20_Click(sender As Object, e As EventArgs) Handles Btn20.Click
         PFelge1.Size = New Size(47, 44)
         PFelge1.Location = New Point(92, 134)
         PFelge2.Size = New Size(47, 44)
@@ -96,7 +96,7 @@ Public Class Form_Q5
         Me.Refresh()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Btn21.Click
+    Private Sub Btn21_Click(sender As Object, e As EventArgs) Handles Btn21.Click
         PFelge1.Size = New Size(49, 46)
         PFelge1.Location = New Point(91, 133)
         PFelge2.Size = New Size(49, 46)
@@ -104,7 +104,7 @@ Public Class Form_Q5
         Me.Refresh()
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
 
         'Fahrzeug auf Template Posieren 
         Dim pozis As Point = PCar.Location
@@ -203,7 +203,7 @@ Public Class Form_Q5
 
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(sender As Object, e As EventArgs) Handles BtnOpen.Click
 
         Dim ofd As New OpenFileDialog
         With ofd
