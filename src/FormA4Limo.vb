@@ -309,8 +309,8 @@ Public Class FormA4Limo
                     Picture.DrawImage(G_Vorn, New Point(36, 97 - Platzhalter))
                     Picture.DrawImage(G_Hinten, New Point(271, 97 - Platzhalter))
 
-                    Picture.DrawImage(BFelge1, GFelge1, HFelge1 - Platzhalter, (PFelge1.Size.Width), PFelge1.Size.Height)
-                    Picture.DrawImage(BFelge2, GFelge2, HFelge2 - Platzhalter, (PFelge2.Size.Width), PFelge2.Size.Height)
+                    Picture.DrawImage(BFelge1, GFelge1, HFelge1 - Platzhalter, PFelge1.Size.Width, PFelge1.Size.Height)
+                    Picture.DrawImage(BFelge2, GFelge2, HFelge2 - Platzhalter, PFelge2.Size.Width, PFelge2.Size.Height)
                     Picture.DrawImage(BG, New Point(0, 0))
                 End Using
 
@@ -325,7 +325,6 @@ Public Class FormA4Limo
                 ' The picture is written into the source tree first so that the HMICarD4 copy
                 ' takes it along.
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68158.png"), Imaging.ImageFormat.Png)
-                Dim Zielpfad As String = mySelectedPath
 
                 ' Anzahl Datein im Quellverzeichnis (source) ermitteln
                 d = 0
@@ -335,23 +334,23 @@ Public Class FormA4Limo
 
                 ' Alle Dateien im zuvor übergebenen Speicherort kopieren lassen
                 Try
-                    CopyDirectoryContents(readFilePath2 & "\_screens", Zielpfad & "_screens")
+                    CopyDirectoryContents(readFilePath2 & "\_screens", mySelectedPath & "_screens")
                     ProgressBar1.Value += (100 / d - 0.5).ToString("00")
-                    CopyDirectoryContents(readFilePath2 & "\_utils", Zielpfad & "_utils")
-                    CopyDirectoryContents(readFilePath2 & "\backup", Zielpfad & "backup")
-                    CopyDirectoryContents(readFilePath2 & "\HMICarD4", Zielpfad & "HMICarD4")
-                    CopyDirectoryContents(readFilePath2 & "\splashscreens", Zielpfad & "splashscreens")
+                    CopyDirectoryContents(readFilePath2 & "\_utils", mySelectedPath & "_utils")
+                    CopyDirectoryContents(readFilePath2 & "\backup", mySelectedPath & "backup")
+                    CopyDirectoryContents(readFilePath2 & "\HMICarD4", mySelectedPath & "HMICarD4")
+                    CopyDirectoryContents(readFilePath2 & "\splashscreens", mySelectedPath & "splashscreens")
 
                     ' Only loose files from the files folder itself are copied here; its
                     ' subfolders were handled above.
-                    CopyDirectoryContents(readFilePath2, Zielpfad)
+                    CopyDirectoryContents(readFilePath2, mySelectedPath)
 
                     ' Progressbar komplett füllen (weil ggf. Rundungsfehler bei DOuble prozentual)
                     ProgressBar1.Value = ProgressBar1.Maximum
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbCr & vbCr & "- GALRAVIO mindestens 2 Minuten laufen lassen" & vbCr & "- SD-Karte einstecken und Anweisungen folgen" & vbCr & "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                     ' Prozentzähler nach Beendigung wieder auf 0 zurücksetzen
-                    ProgressBar1.Value = "0"
+                    ProgressBar1.Value = 0
 
                     ' Nach Fertigstellung: Bild 68158.png im Verzeichnis "HMICarD4" löschen
                     Dim Pfad As String = readFilePath2 & "\HMICarD4\68158.png"

@@ -121,8 +121,7 @@ Public Class Form_A4Allroad
     Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
 
         ' Anpassung Reifen an Höhe des Fahrzeugs
-        Dim yAxis As Point = PCar.Location
-        Dim carPosY As Integer = yAxis.Y
+        Dim carPosY As Integer = PCar.Location.Y
         ' Here the offset is measured from 33. At Y = 35 posDiff is 2, so the tyres go to 97 - 2 =
         ' 95.
         Dim posDiff As Integer = carPosY - 33
@@ -144,7 +143,7 @@ Public Class Form_A4Allroad
         Dim felgenPosX1, felgenPosY1, felgenPosX2, felgenPosY2 As Integer
 
         'felgen_01
-        If ((PFelge1.Size).Width = 43) Then
+        If (PFelge1.Size.Width = 43) Then
             ' Positions are the form positions shifted by 33 each way, e.g. 76,136 on the form
             ' gives 43,103 in the picture.
             felgenPosX1 = 43
@@ -154,7 +153,7 @@ Public Class Form_A4Allroad
             felgenPosY2 = 103
 
             'felgen_02
-        ElseIf ((PFelge1.Size).Width = 45) Then
+        ElseIf (PFelge1.Size.Width = 45) Then
             felgenPosX1 = 42
             felgenPosY1 = 102
 
@@ -162,7 +161,7 @@ Public Class Form_A4Allroad
             felgenPosY2 = 102
 
             'felgen_03
-        ElseIf ((PFelge1.Size).Width = 47) Then
+        ElseIf (PFelge1.Size.Width = 47) Then
             felgenPosX1 = 41
             felgenPosY1 = 101
 
@@ -170,7 +169,7 @@ Public Class Form_A4Allroad
             felgenPosY2 = 101
 
             ' felgen_04
-        ElseIf ((PFelge1.Size).Width = 49) Then
+        ElseIf (PFelge1.Size.Width = 49) Then
             felgenPosX1 = 40
             felgenPosY1 = 100
 
@@ -207,8 +206,7 @@ Public Class Form_A4Allroad
 
             If (.ShowDialog() = DialogResult.OK) Then
 
-                Dim pbimage = PResult.Image
-                pbimage.Save(SaveFileDialog1.FileName, ImageFormat.Png)
+                PResult.Image.Save(SaveFileDialog1.FileName, ImageFormat.Png)
 
             End If
         End With
@@ -270,8 +268,7 @@ Public Class Form_A4Allroad
 
 
                 ' Anpassung Reifen an Höhe des Fahrzeugs
-                Dim yAxis As Point = PCar.Location
-                Dim carPosY As Integer = yAxis.Y
+                Dim carPosY As Integer = PCar.Location.Y
                 ' Measured from 33, as the save does. At Y = 35 posDiff is 2, so the tyres go to
                 ' 97 - 2 = 95.
                 Dim posDiff As Integer = carPosY - 33
@@ -291,7 +288,7 @@ Public Class Form_A4Allroad
                 ' Anpassungen Reifen/Felgen
                 Dim felgenPosX1, felgenPosY1, felgenPosX2, felgenPosY2 As Integer
                 'felgen_01
-                If ((PFelge1.Size).Width = 43) Then
+                If (PFelge1.Size.Width = 43) Then
                     felgenPosX1 = 43
                     felgenPosY1 = 103
 
@@ -299,7 +296,7 @@ Public Class Form_A4Allroad
                     felgenPosY2 = 103
 
                     'felgen_02
-                ElseIf ((PFelge1.Size).Width = 45) Then
+                ElseIf (PFelge1.Size.Width = 45) Then
                     felgenPosX1 = 42
                     felgenPosY1 = 102
 
@@ -307,7 +304,7 @@ Public Class Form_A4Allroad
                     felgenPosY2 = 102
 
                     'felgen_03
-                ElseIf ((PFelge1.Size).Width = 47) Then
+                ElseIf (PFelge1.Size.Width = 47) Then
                     felgenPosX1 = 41
                     felgenPosY1 = 101
 
@@ -315,7 +312,7 @@ Public Class Form_A4Allroad
                     felgenPosY2 = 101
 
                     ' felgen_04
-                ElseIf ((PFelge1.Size).Width = 49) Then
+                ElseIf (PFelge1.Size.Width = 49) Then
                     felgenPosX1 = 40
                     felgenPosY1 = 100
 
@@ -342,7 +339,6 @@ Public Class Form_A4Allroad
                 ' Pfade erzeugen       
                 Dim filesPath = Application.StartupPath & "\files"
                 Dim pngImagePath = filesPath & "\HMICarD4\68167.png"
-                Dim sdStick As String = selectedPath
 
                 ' Bild erzeugen
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68167.png"), ImageFormat.Png)
@@ -355,20 +351,20 @@ Public Class Form_A4Allroad
 
                 Try
                     ' Dateien kopieren [Quellpfad, Zielpfad]
-                    CopyDirectoryContents(filesPath + "\_screens", sdStick + "_screens")
+                    CopyDirectoryContents(filesPath + "\_screens", selectedPath + "_screens")
                     ProgressBar1.Value = ProgressBar1.Value + (100 / d - 0.5).ToString("00")
-                    CopyDirectoryContents(filesPath + "\_utils", sdStick + "_utils")
-                    CopyDirectoryContents(filesPath + "\backup", sdStick + "backup")
-                    CopyDirectoryContents(filesPath + "\HMICarD4", sdStick + "HMICarD4")
-                    CopyDirectoryContents(filesPath + "\splashscreens", sdStick + "splashscreens")
-                    CopyDirectoryContents(filesPath, sdStick)
+                    CopyDirectoryContents(filesPath + "\_utils", selectedPath + "_utils")
+                    CopyDirectoryContents(filesPath + "\backup", selectedPath + "backup")
+                    CopyDirectoryContents(filesPath + "\HMICarD4", selectedPath + "HMICarD4")
+                    CopyDirectoryContents(filesPath + "\splashscreens", selectedPath + "splashscreens")
+                    CopyDirectoryContents(filesPath, selectedPath)
                     ProgressBar1.Value = ProgressBar1.Maximum
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbCr & vbCr &
                                     "- GALRAVIO mindestens 2 Minuten laufen lassen" & vbCr &
                                     "- SD-Karte einstecken und Anweisungen folgen" & vbCr &
                                     "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ' Progressmeter zurück auf 0
-                    ProgressBar1.Value = "0"
+                    ProgressBar1.Value = 0
                     ' It is deleted only after a successful export, so after an error the
                     ' generated picture stays in the files folder.
                     If System.IO.File.Exists(pngImagePath) Then

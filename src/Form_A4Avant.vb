@@ -364,10 +364,6 @@ Public Class Form_A4Avant
                 'BILD ERSTELLEN
                 Me.PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68157.png"), System.Drawing.Imaging.ImageFormat.Png)
 
-                'AUF SD-KARTE KOPIEREN
-                Dim MyDir As String
-                MyDir = Laufwerk
-
                 'ANZAHL FILES ZÄHLEN
                 d = 0
                 For Each file As String In Directory.GetFiles(myfolder, "*.*")
@@ -379,15 +375,15 @@ Public Class Form_A4Avant
                 Try
 
                     'COPY files
-                    CopyDirectoryContents(myfolder & "\_screens", MyDir & "_screens")
+                    CopyDirectoryContents(myfolder & "\_screens", Laufwerk & "_screens")
                     ProgressBar1.Value += ((100 / d) - 0.5).ToString("00")
-                    CopyDirectoryContents(myfolder & "\_utils", MyDir & "_utils")
-                    CopyDirectoryContents(myfolder & "\backup", MyDir & "backup")
-                    CopyDirectoryContents(myfolder & "\HMICarD4", MyDir & "HMICarD4")
-                    CopyDirectoryContents(myfolder & "\splashscreens", MyDir & "splashscreens")
+                    CopyDirectoryContents(myfolder & "\_utils", Laufwerk & "_utils")
+                    CopyDirectoryContents(myfolder & "\backup", Laufwerk & "backup")
+                    CopyDirectoryContents(myfolder & "\HMICarD4", Laufwerk & "HMICarD4")
+                    CopyDirectoryContents(myfolder & "\splashscreens", Laufwerk & "splashscreens")
                     ' Copies the top-level files last. The subfolders were copied above because
                     ' CopyDirectoryContents does not recurse.
-                    CopyDirectoryContents(myfolder, MyDir)
+                    CopyDirectoryContents(myfolder, Laufwerk)
                     ProgressBar1.Value = ProgressBar1.Maximum
 
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbCr & vbCr & "- GALRAVIO mindestens 2 Minuten laufen lassen" & vbCr & "- SD-Karte einstecken und Anweisungen folgen" & vbCr & "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)

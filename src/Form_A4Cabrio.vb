@@ -97,9 +97,7 @@ Public Class Form_A4Cabrio
     End Sub
     Private Sub BtnSave_Click(sender As System.Object, e As System.EventArgs) Handles BtnSave.Click
         Dim autoY As Integer
-        Dim temp As Point
-        temp = PCar.Location
-        autoY = temp.Y
+        autoY = PCar.Location.Y
 
         ' The car starts at Y 36, so yOffset is 3 there and 13 at the lowest step (46). For
         ' example, the tyres are drawn at 97 - 3 = 94, which is their screen Y of 130 minus the
@@ -234,9 +232,7 @@ Public Class Form_A4Cabrio
 
                 '************************************************* Skripterstellung *************************************************
                 Dim autoY As Integer
-                Dim temp As Point
-                temp = PCar.Location
-                autoY = temp.Y
+                autoY = PCar.Location.Y
 
                 Dim yOffset = autoY - 33
 
@@ -300,8 +296,6 @@ Public Class Form_A4Cabrio
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68169.png"), System.Drawing.Imaging.ImageFormat.Png)
                 '************************************************ Bilder kopieren ********************************************************
 
-                Dim destination As String = SD_PATH
-
                 Dim Files1 As String() = Directory.GetFiles(files, "*.*")      'Get All Files From Object Direcory
 
                 Dim path As String
@@ -313,15 +307,15 @@ Public Class Form_A4Cabrio
                 Next
 
                 Try
-                    CopyDirectoryContents(files + "\_screens", destination + "_screens")
+                    CopyDirectoryContents(files + "\_screens", SD_PATH + "_screens")
                     ProgressBar1.Value = ProgressBar1.Value + (100 / d - 0.5).ToString("00")
-                    CopyDirectoryContents(files + "\_utils", destination + "_utils")
-                    CopyDirectoryContents(files + "\backup", destination + "backup")
-                    CopyDirectoryContents(files + "\HMICarD4", destination + "HMICarD4")
-                    CopyDirectoryContents(files + "\splashscreens", destination + "splashscreens")
+                    CopyDirectoryContents(files + "\_utils", SD_PATH + "_utils")
+                    CopyDirectoryContents(files + "\backup", SD_PATH + "backup")
+                    CopyDirectoryContents(files + "\HMICarD4", SD_PATH + "HMICarD4")
+                    CopyDirectoryContents(files + "\splashscreens", SD_PATH + "splashscreens")
                     ' This copies only the top-level files of the files folder into the card root.
                     ' The subfolders above are copied one by one.
-                    CopyDirectoryContents(files, destination)
+                    CopyDirectoryContents(files, SD_PATH)
 
                     ProgressBar1.Value = ProgressBar1.Maximum
 
@@ -330,7 +324,7 @@ Public Class Form_A4Cabrio
                                   "- SD-Karte einstecken und Anweisungen folgen" & vbCr &
                                   "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen",
                                   "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    ProgressBar1.Value = "0"
+                    ProgressBar1.Value = 0
                     ' Deleting the composite leaves the files folder as it was before the export.
                     Dim rDelete As String = files + "\HMICarD4\68169.png"
                     If IO.File.Exists(rDelete) Then

@@ -102,12 +102,11 @@ Public Class Form_A5
     Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
         Dim kopie As Bitmap
 
-        Dim difY = PCar.Location
         ' noshadow is how far the car sits below its highest position plus 4, so it runs from 4
         ' (Top 37) to 14 (Top 47). Tyres and rims stay fixed on screen, so in the composite they
         ' move up as the car is lowered: 97 - noshadow = 130 - PCar.Top, e.g. Top 41 gives tyre y
         ' 89.
-        Dim noshadow = difY.Y - 33
+        Dim noshadow = PCar.Location.Y - 33
         kopie = New Bitmap(PCar.Image)
 
         Dim wheelsmokeva As Bitmap
@@ -255,8 +254,7 @@ Public Class Form_A5
 
                 Dim kopie As Bitmap
 
-                Dim difY = PCar.Location
-                Dim noshadow = difY.Y - 33
+                Dim noshadow = PCar.Location.Y - 33
                 kopie = New Bitmap(PCar.Image)
 
                 Dim wheelsmokeva As Bitmap
@@ -326,8 +324,6 @@ Public Class Form_A5
                 ' helper files. It is deleted below only after a successful export.
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68168.png"), ImageFormat.Png)
 
-                Dim B As String = targetFolder
-
                 d = 0
                 For Each filePath As String In Directory.GetFiles(imagefile, "*.*")
 
@@ -337,21 +333,20 @@ Public Class Form_A5
 
                 Try
 
-                    CopyDirectoryContents(imagefile + "\_screens", B + "_screens")
-                    Dim prog As Double = 100 / d - 0.5
-                    ProgressBar1.Value += prog.ToString("00")
+                    CopyDirectoryContents(imagefile + "\_screens", targetFolder + "_screens")
+                    ProgressBar1.Value += (100 / d - 0.5).ToString("00")
 
-                    CopyDirectoryContents(imagefile + "\_utils", B + "_utils")
-                    CopyDirectoryContents(imagefile + "\backup", B + "backup")
-                    CopyDirectoryContents(imagefile + "\HMICarD4", B + "HMICarD4")
-                    CopyDirectoryContents(imagefile + "\splashscreens", B + "splashscreens")
+                    CopyDirectoryContents(imagefile + "\_utils", targetFolder + "_utils")
+                    CopyDirectoryContents(imagefile + "\backup", targetFolder + "backup")
+                    CopyDirectoryContents(imagefile + "\HMICarD4", targetFolder + "HMICarD4")
+                    CopyDirectoryContents(imagefile + "\splashscreens", targetFolder + "splashscreens")
                     ' Copies only the top-level files of the files folder, because the copy helper
                     ' does not recurse. Each subfolder therefore needs its own call above.
-                    CopyDirectoryContents(imagefile, B)
+                    CopyDirectoryContents(imagefile, targetFolder)
 
                     ProgressBar1.Value = ProgressBar1.Maximum
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbCr & vbCr & "- GALRAVIO mindestens 2 Minuten laufen lassen" & vbCr & "- SD-Karte einstecken und Anweisungen folgen" & vbCr & "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    ProgressBar1.Value = "0"
+                    ProgressBar1.Value = 0
 
                     Dim fileName As String = imagefile + "\HMICarD4\68168.png"
 

@@ -12,7 +12,7 @@ Public Class Form_A6Allroad
         End Set
     End Property
     Private d As Integer
-    Private myFileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath())
+    Private myFileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
 
     'Form closed
     Private Sub Form_A6Allroad_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -188,9 +188,9 @@ Public Class Form_A6Allroad
             graph.DrawImage(sourceReifenBitmap, New Point(37, 97 - deltaY))
             graph.DrawImage(sourceReifenBitmap2, New Point(271, 97 - deltaY))
 
-            graph.DrawImage(sourceFelgeBitmap1, f1F, f1H - deltaY, PFelge1.Size().Width(), PFelge1.Size().Height())
+            graph.DrawImage(sourceFelgeBitmap1, f1F, f1H - deltaY, PFelge1.Size.Width, PFelge1.Size.Height)
 
-            graph.DrawImage(sourceFelgeBitmap2, f2F, f2H - deltaY, PFelge2.Size().Width(), PFelge2.Size().Height())
+            graph.DrawImage(sourceFelgeBitmap2, f2F, f2H - deltaY, PFelge2.Size.Width, PFelge2.Size.Height)
 
             graph.DrawImage(sourceCarBitmap, New Point(0, 0))
 
@@ -321,9 +321,9 @@ Public Class Form_A6Allroad
                     graph.DrawImage(sourceReifenBitmap, New Point(37, 97 - deltaY))
                     graph.DrawImage(sourceReifenBitmap2, New Point(271, 97 - deltaY))
 
-                    graph.DrawImage(sourceFelgeBitmap1, f1F, f1H - deltaY, PFelge1.Size().Width(), PFelge1.Size().Height())
+                    graph.DrawImage(sourceFelgeBitmap1, f1F, f1H - deltaY, PFelge1.Size.Width, PFelge1.Size.Height)
 
-                    graph.DrawImage(sourceFelgeBitmap2, f2F, f2H - deltaY, PFelge2.Size().Width(), PFelge2.Size().Height())
+                    graph.DrawImage(sourceFelgeBitmap2, f2F, f2H - deltaY, PFelge2.Size.Width, PFelge2.Size.Height)
 
                     graph.DrawImage(sourceCarBitmap, New Point(0, 0))
 
@@ -342,8 +342,6 @@ Public Class Form_A6Allroad
                 ' carries it to the card. It is deleted again only after a successful export.
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68158.png"), System.Drawing.Imaging.ImageFormat.Png)
 
-                Dim destPath = selectedFolderPath
-
                 d = 0
                 For Each file As String In System.IO.Directory.GetFiles(appPath, "*.*")
                     d = d + 1
@@ -351,22 +349,22 @@ Public Class Form_A6Allroad
 
 
                 Try
-                    CopyDirectoryContents(appPath & "\_screens", destPath & "_screens")
+                    CopyDirectoryContents(appPath & "\_screens", selectedFolderPath & "_screens")
 
 
                     ProgressBar1.Value += (100 / d - 0.5).ToString("00")
 
-                    CopyDirectoryContents(appPath & "\_utils", destPath & "_utils")
+                    CopyDirectoryContents(appPath & "\_utils", selectedFolderPath & "_utils")
 
-                    CopyDirectoryContents(appPath & "\backup", destPath & "backup")
+                    CopyDirectoryContents(appPath & "\backup", selectedFolderPath & "backup")
 
-                    CopyDirectoryContents(appPath & "\HMICarD4", destPath & "HMICarD4")
-                    CopyDirectoryContents(appPath & "\splashscreens", destPath & "splashscreens")
+                    CopyDirectoryContents(appPath & "\HMICarD4", selectedFolderPath & "HMICarD4")
+                    CopyDirectoryContents(appPath & "\splashscreens", selectedFolderPath & "splashscreens")
 
 
                     ' CopyDirectoryContents copies top-level files only, which is why each
                     ' subfolder is copied on its own above.
-                    CopyDirectoryContents(appPath, destPath)
+                    CopyDirectoryContents(appPath, selectedFolderPath)
 
                     ProgressBar1.Value = ProgressBar1.Maximum
 
@@ -378,7 +376,7 @@ Public Class Form_A6Allroad
                                            System.Windows.Forms.MessageBoxButtons.OK,
                                            System.Windows.Forms.MessageBoxIcon.Information)
 
-                    Me.ProgressBar1.Value = "0"
+                    Me.ProgressBar1.Value = 0
 
                     Dim filePath = String.Concat(appPath, "\HMICarD4\68158.png")
 

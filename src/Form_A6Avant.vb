@@ -102,8 +102,7 @@ Public Class Form_A6Avant
         ' KOTBH is how far the body has been lowered from Y = 33, from 0 to 10. The composite
         ' draws the body at (0,0), so the tyres and rims are drawn KOTBH higher instead. For
         ' example, Top = 37 gives KOTBH = 4, and the tyres are drawn at y = 93.
-        Dim roundedTOP = PCar.Location.Y
-        Dim KOTBH As Integer = roundedTOP - 33
+        Dim KOTBH As Integer = PCar.Location.Y - 33
         Dim PX As Bitmap = New Bitmap(PCar.Image)
         Dim PS As Bitmap = New Bitmap(PCarSchatten.Image)
         Dim R1 As Bitmap = New Bitmap(PReifen1.Image)
@@ -209,8 +208,7 @@ Public Class Form_A6Avant
             If .ShowDialog() = DialogResult.OK Then
                 Dim newFolder = FBD.SelectedPath
                 If Not newFolder.EndsWith(IO.Path.DirectorySeparatorChar) Then newFolder &= IO.Path.DirectorySeparatorChar
-                Dim roundedTOP = PCar.Location.Y
-                Dim KOTBH As Integer = roundedTOP - 33
+                Dim KOTBH As Integer = PCar.Location.Y - 33
                 Dim PX As Bitmap = New Bitmap(PCar.Image)
                 Dim PS As Bitmap = New Bitmap(PCarSchatten.Image)
                 Dim R1 As Bitmap = New Bitmap(PReifen1.Image)
@@ -259,25 +257,23 @@ Public Class Form_A6Avant
                 ' successful export.
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68152.png"), Drawing.Imaging.ImageFormat.Png)
 
-                Dim targetDir As String = newFolder
-
                 d = 0
                 For Each foundFile In IO.Directory.GetFiles(strPath, "*.*")
                     d += 1
                 Next foundFile
 
                 Try
-                    CopyDirectoryContents(strPath & "\_screens", targetDir & "_screens")
+                    CopyDirectoryContents(strPath & "\_screens", newFolder & "_screens")
                     ProgressBar1.Value += (100 / d - 0.5).ToString("00")
-                    CopyDirectoryContents(strPath & "\_utils", targetDir & "_utils")
-                    CopyDirectoryContents(strPath & "\backup", targetDir & "backup")
-                    CopyDirectoryContents(strPath & "\HMICarD4", targetDir & "HMICarD4")
-                    CopyDirectoryContents(strPath & "\splashscreens", targetDir & "splashscreens")
+                    CopyDirectoryContents(strPath & "\_utils", newFolder & "_utils")
+                    CopyDirectoryContents(strPath & "\backup", newFolder & "backup")
+                    CopyDirectoryContents(strPath & "\HMICarD4", newFolder & "HMICarD4")
+                    CopyDirectoryContents(strPath & "\splashscreens", newFolder & "splashscreens")
                     ' Top-level files are copied after the subfolders.
-                    CopyDirectoryContents(strPath, targetDir)
+                    CopyDirectoryContents(strPath, newFolder)
                     ProgressBar1.Value = ProgressBar1.Maximum
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbCr & vbCr & "- GALRAVIO mindestens 2 Minuten laufen lassen" & vbCr & "- SD-Karte einstecken und Anweisungen folgen" & vbCr & "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    ProgressBar1.Value = "0"
+                    ProgressBar1.Value = 0
                     Dim delfile = strPath & "\HMICarD4\68152.png"
                     If IO.File.Exists(delfile) Then IO.File.Delete(delfile)
                 Catch ex As Exception

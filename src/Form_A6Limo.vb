@@ -356,8 +356,6 @@ Public Class Form_A6Limo
                 ' Das Bild im HMICar-Ordner dann in andere VAG-Dateien einfügen
 
                 ' Ordnerinhalt zählen
-                Dim tonimagefolder As String = folder 'Der Ordner, welchen die SD-Karte später symbolisieren muss.
-
                 ' Only top-level files are counted; subfolders are not.
                 d = 0
                 For Each file As String In Directory.GetFiles(startingPathImage, "*.*")
@@ -368,23 +366,23 @@ Public Class Form_A6Limo
                 Try
 
                     ' Kopiervorgang mit ProgressBar-Simulation
-                    CopyDirectoryContents(startingPathImage & "\_screens", tonimagefolder & "_screens")
+                    CopyDirectoryContents(startingPathImage & "\_screens", folder & "_screens")
                     ' One step is 100/d - 0.5 rounded to two digits. For example, with d = 3 this
                     ' gives 32.83, which becomes 33.
-                    ProgressBar1.Value = ProgressBar1.Value + CDbl((100 / d - 0.5).ToString("00"))
-                    CopyDirectoryContents(startingPathImage & "\_utils", tonimagefolder & "_utils")
-                    CopyDirectoryContents(startingPathImage & "\backup", tonimagefolder & "backup")
-                    CopyDirectoryContents(startingPathImage & "\HMICarD4", tonimagefolder & "HMICarD4")
-                    CopyDirectoryContents(startingPathImage & "\splashscreens", tonimagefolder & "splashscreens")
+                    ProgressBar1.Value = ProgressBar1.Value + (100 / d - 0.5).ToString("00")
+                    CopyDirectoryContents(startingPathImage & "\_utils", folder & "_utils")
+                    CopyDirectoryContents(startingPathImage & "\backup", folder & "backup")
+                    CopyDirectoryContents(startingPathImage & "\HMICarD4", folder & "HMICarD4")
+                    CopyDirectoryContents(startingPathImage & "\splashscreens", folder & "splashscreens")
                     ' This copies the top-level files of the files folder into the chosen folder
                     ' itself.
-                    CopyDirectoryContents(startingPathImage, tonimagefolder)
+                    CopyDirectoryContents(startingPathImage, folder)
 
                     ProgressBar1.Value = ProgressBar1.Maximum
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbNewLine & vbNewLine & "- GALRAVIO mindestens 2 Minuten laufen lassen" & vbNewLine & "- SD-Karte einstecken und Anweisungen folgen" & vbNewLine & "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                     ' The bar is only reset after the message box is closed.
-                    ProgressBar1.Value = "0"
+                    ProgressBar1.Value = 0
 
                     Dim FILE_NAME As String = startingPathImage & "\HMICarD4\68153.png"
 

@@ -1,6 +1,4 @@
-Imports System.Drawing
 Imports System.Drawing.Drawing2D
-Imports System.Drawing.Image
 Imports System.IO
 Public Class Form_Q5
 
@@ -107,8 +105,7 @@ Public Class Form_Q5
     Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
 
         'Fahrzeug auf Template Posieren 
-        Dim pozis As Point = PCar.Location
-        Dim intField As Integer = pozis.Y 'für Yaxis des Fahrzeuges
+        Dim intField As Integer = PCar.Location.Y 'für Yaxis des Fahrzeuges
         ' Shifts wheels from form coordinates into the 327x187 picture, where the car is always
         ' drawn at 0,0. At the start height Y=36 this gives 3, so the tyres land at 97-3=94. At
         ' the lowest allowed Y=46 it gives 13, so the tyres land at 84. A lowered car therefore
@@ -118,8 +115,6 @@ Public Class Form_Q5
         Dim i2 As Integer
         Dim i3 As Integer
         Dim i4 As Integer
-        Dim i5 As Integer
-        Dim i6 As Integer
         Dim bmpAuto As New Bitmap(PCar.Image)
 
         Dim bmpAutoSchatt As New Bitmap(PCarSchatten.Image)
@@ -256,8 +251,7 @@ Public Class Form_Q5
                 Dim Datei As String
 
                 'Fahrzeug auf Template Posieren
-                Dim pozis As Point = PCar.Location
-                Dim intField As Integer = pozis.Y 'für Yaxis des Fahrzeuges
+                Dim intField As Integer = PCar.Location.Y 'für Yaxis des Fahrzeuges
                 Dim intDiff As Integer = intField - 33 'Differenz bestimmen um Fahrzeug auf Template zu setzen
                 Dim i1 As Integer
                 Dim i2 As Integer
@@ -320,20 +314,18 @@ Public Class Form_Q5
                 'File Export Machun
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68159.png"), Imaging.ImageFormat.Png)
 
-                Dim MyPath As String = Zielpfad 'für SD Karte
-
                 'File Counter - nicht entfernen
                 d = 0
                 For Each Datei In Directory.GetFiles(Quellpfad, "*.*")
-                    d = (d + 1)
+                    d = d + 1
                 Next Datei
 
                 'File Copy Machine - Dateien löschen,überschreiben, Kopieren
-                Dim TargetScreens As String = MyPath & "_screens"
-                Dim TargetScripts As String = MyPath & "_utils"
-                Dim TargetBackup As String = MyPath & "backup"
-                Dim TargetDirect As String = MyPath & "HMICarD4"
-                Dim Targetpixelw As String = MyPath & "splashscreens"
+                Dim TargetScreens As String = Zielpfad & "_screens"
+                Dim TargetScripts As String = Zielpfad & "_utils"
+                Dim TargetBackup As String = Zielpfad & "backup"
+                Dim TargetDirect As String = Zielpfad & "HMICarD4"
+                Dim Targetpixelw As String = Zielpfad & "splashscreens"
                 Try
 
                     CopyDirectoryContents(Quellpfad & "\_screens", TargetScreens)
@@ -346,7 +338,7 @@ Public Class Form_Q5
                     CopyDirectoryContents(Quellpfad & "\splashscreens", Targetpixelw)
                     ' Top-level files are copied after the subfolders. Subfolders of Quellpfad are
                     ' not copied by this call.
-                    CopyDirectoryContents(Quellpfad, MyPath)
+                    CopyDirectoryContents(Quellpfad, Zielpfad)
                     ' Set to full after all copies, whatever the step above reached.
                     ProgressBar1.Value = ProgressBar1.Maximum
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbCr & vbCr &
@@ -354,7 +346,7 @@ Public Class Form_Q5
                                     "- SD-Karte einstecken und Anweisungen folgen" & vbCr &
                                     "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    ProgressBar1.Value = ("0")
+                    ProgressBar1.Value = 0
                     'Wiederholungsschleife verhindern
                     DeleteFile = Quellpfad & "\HMICarD4\68159.png"
                     If System.IO.File.Exists(DeleteFile) = True Then
