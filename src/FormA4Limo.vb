@@ -265,7 +265,7 @@ Public Class FormA4Limo
                 Dim G_Vorn As Bitmap
                 Dim G_Hinten As Bitmap
                 Dim G_Schatten As Bitmap
-                Dim readFilePath2 as string
+                Dim readFilePath as string
 
                 BG = New Bitmap(PCar.Image)
                 G_Schatten = New Bitmap(PCarSchatten.Image)
@@ -321,29 +321,29 @@ Public Class FormA4Limo
                 PResult.Image = GG
 
                 ' 68158.png im Verzeichnis "HMICarD4" ablegen
-                readFilePath2 = Application.StartupPath & "\files"
+                readFilePath = Application.StartupPath & "\files"
                 ' The picture is written into the source tree first so that the HMICarD4 copy
                 ' takes it along.
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68158.png"), Imaging.ImageFormat.Png)
 
                 ' Anzahl Datein im Quellverzeichnis (source) ermitteln
                 d = 0
-                For Each File In System.IO.Directory.GetFiles(readFilePath2, "*.*")
+                For Each File In System.IO.Directory.GetFiles(readFilePath, "*.*")
                     d = d + 1
                 Next
 
                 ' Alle Dateien im zuvor übergebenen Speicherort kopieren lassen
                 Try
-                    CopyDirectoryContents(readFilePath2 & "\_screens", mySelectedPath & "_screens")
+                    CopyDirectoryContents(readFilePath & "\_screens", mySelectedPath & "_screens")
                     ProgressBar1.Value += (100 / d - 0.5).ToString("00")
-                    CopyDirectoryContents(readFilePath2 & "\_utils", mySelectedPath & "_utils")
-                    CopyDirectoryContents(readFilePath2 & "\backup", mySelectedPath & "backup")
-                    CopyDirectoryContents(readFilePath2 & "\HMICarD4", mySelectedPath & "HMICarD4")
-                    CopyDirectoryContents(readFilePath2 & "\splashscreens", mySelectedPath & "splashscreens")
+                    CopyDirectoryContents(readFilePath & "\_utils", mySelectedPath & "_utils")
+                    CopyDirectoryContents(readFilePath & "\backup", mySelectedPath & "backup")
+                    CopyDirectoryContents(readFilePath & "\HMICarD4", mySelectedPath & "HMICarD4")
+                    CopyDirectoryContents(readFilePath & "\splashscreens", mySelectedPath & "splashscreens")
 
                     ' Only loose files from the files folder itself are copied here; its
                     ' subfolders were handled above.
-                    CopyDirectoryContents(readFilePath2, mySelectedPath)
+                    CopyDirectoryContents(readFilePath, mySelectedPath)
 
                     ' Progressbar komplett füllen (weil ggf. Rundungsfehler bei DOuble prozentual)
                     ProgressBar1.Value = ProgressBar1.Maximum
@@ -353,7 +353,7 @@ Public Class FormA4Limo
                     ProgressBar1.Value = 0
 
                     ' Nach Fertigstellung: Bild 68158.png im Verzeichnis "HMICarD4" löschen
-                    Dim Pfad As String = readFilePath2 & "\HMICarD4\68158.png"
+                    Dim Pfad As String = readFilePath & "\HMICarD4\68158.png"
                     ' This runs only after every copy succeeded. After an exception the picture
                     ' stays in the source folder.
                     If System.IO.File.Exists(Pfad) = True Then

@@ -155,17 +155,17 @@ Public Class Form_A4Avant
         PWagen = New Bitmap(PCar.Image)
         Dim PWagenSchatten As Bitmap
         PWagenSchatten = New Bitmap(PCarSchatten.Image)
-        Dim PReifen1 As Bitmap
-        PReifen1 = New Bitmap(Me.PReifen1.Image)
-        Dim PReifen2 As Bitmap
-        PReifen2 = New Bitmap(Me.PReifen2.Image)
-        Dim PFelge1 As Bitmap
-        PFelge1 = New Bitmap(Me.PFelge1.Image)
-        Dim PFelge2 As Bitmap
-        PFelge2 = New Bitmap(Me.PFelge2.Image)
-        Dim PResult As Bitmap
+        Dim Reifen1 As Bitmap
+        Reifen1 = New Bitmap(Me.PReifen1.Image)
+        Dim Reifen2 As Bitmap
+        Reifen2 = New Bitmap(Me.PReifen2.Image)
+        Dim Felge1 As Bitmap
+        Felge1 = New Bitmap(Me.PFelge1.Image)
+        Dim Felge2 As Bitmap
+        Felge2 = New Bitmap(Me.PFelge2.Image)
+        Dim Ergebnis As Bitmap
         ' Same size as the car picture, so the composite matches the car image one to one.
-        PResult = New Bitmap(377, 198)
+        Ergebnis = New Bitmap(377, 198)
 
         Dim PosFV As Integer
         Dim PosFH As Integer
@@ -188,32 +188,32 @@ Public Class Form_A4Avant
         ' Drawing order sets the overlap: shadow at the bottom, then tyres, then rims, then the
         ' car body on top so it covers the wheel arches. Reordering changes which layer hides
         ' which.
-        Using grfcover As Graphics = Graphics.FromImage(PResult)
+        Using grfcover As Graphics = Graphics.FromImage(Ergebnis)
             grfcover.DrawImage(PWagenSchatten, New Point(0, 0))
 
             'Reifen 1 X,Y
-            grfcover.DrawImage(PReifen1, New Point(36, 97 - PosY))
+            grfcover.DrawImage(Reifen1, New Point(36, 97 - PosY))
 
             'Reifen 2 X,Y
-            grfcover.DrawImage(PReifen2, New Point(271, 97 - PosY))
+            grfcover.DrawImage(Reifen2, New Point(271, 97 - PosY))
 
             'Felge 1 X,Y
-            grfcover.DrawImage(PFelge1, PosFV, PosFH - PosY, Me.PFelge1.Size.Width, Me.PFelge1.Size.Height)
+            grfcover.DrawImage(Felge1, PosFV, PosFH - PosY, Me.PFelge1.Size.Width, Me.PFelge1.Size.Height)
 
             'Felge 2 X,Y
-            grfcover.DrawImage(PFelge2, PosFVx, PosFHx - PosY, Me.PFelge2.Size.Width, Me.PFelge2.Size.Height)
+            grfcover.DrawImage(Felge2, PosFVx, PosFHx - PosY, Me.PFelge2.Size.Width, Me.PFelge2.Size.Height)
 
             'Fahrzeug X,Y
             grfcover.DrawImage(PWagen, New Point(0, 0))
 
         End Using
 
-        For Each Bild As Bitmap In {PWagen, PWagenSchatten, PReifen1, PReifen2, PFelge1, PFelge2}
+        For Each Bild As Bitmap In {PWagen, PWagenSchatten, Reifen1, Reifen2, Felge1, Felge2}
             Bild.Dispose()
         Next
         If Me.PResult.Image IsNot Nothing Then Me.PResult.Image.Dispose()
         'Bild
-        Me.PResult.Image = PResult
+        Me.PResult.Image = Ergebnis
 
         With Me.SaveFileDialog1
             .RestoreDirectory = True
@@ -303,16 +303,16 @@ Public Class Form_A4Avant
                 PWagen = New Bitmap(PCar.Image)
                 Dim PWagenSchatten As Bitmap
                 PWagenSchatten = New Bitmap(PCarSchatten.Image)
-                Dim PReifen1 As Bitmap
-                PReifen1 = New Bitmap(Me.PReifen1.Image)
-                Dim PReifen2 As Bitmap
-                PReifen2 = New Bitmap(Me.PReifen2.Image)
-                Dim PFelge1 As Bitmap
-                PFelge1 = New Bitmap(Me.PFelge1.Image)
-                Dim PFelge2 As Bitmap
-                PFelge2 = New Bitmap(Me.PFelge2.Image)
-                Dim PResult As Bitmap
-                PResult = New Bitmap(377, 198)
+                Dim Reifen1 As Bitmap
+                Reifen1 = New Bitmap(Me.PReifen1.Image)
+                Dim Reifen2 As Bitmap
+                Reifen2 = New Bitmap(Me.PReifen2.Image)
+                Dim Felge1 As Bitmap
+                Felge1 = New Bitmap(Me.PFelge1.Image)
+                Dim Felge2 As Bitmap
+                Felge2 = New Bitmap(Me.PFelge2.Image)
+                Dim Ergebnis As Bitmap
+                Ergebnis = New Bitmap(377, 198)
 
                 Dim PosFV As Integer
                 Dim PosFH As Integer
@@ -329,34 +329,34 @@ Public Class Form_A4Avant
                         PosFV = 40 : PosFH = 100 : PosFVx = 275 : PosFHx = 100
                 End Select
 
-                Using grfcover As Graphics = Graphics.FromImage(PResult)
+                Using grfcover As Graphics = Graphics.FromImage(Ergebnis)
                     grfcover.DrawImage(PWagenSchatten, New Point(0, 0))
 
                     'Reifen 1 X,Y
-                    grfcover.DrawImage(PReifen1, New Point(36, 97 - PosY))
+                    grfcover.DrawImage(Reifen1, New Point(36, 97 - PosY))
 
                     'Reifen 2 X,Y
-                    grfcover.DrawImage(PReifen2, New Point(271, 97 - PosY))
+                    grfcover.DrawImage(Reifen2, New Point(271, 97 - PosY))
 
                     'Felge 1 X,Y
-                    grfcover.DrawImage(PFelge1, PosFV, PosFH - PosY, Me.PFelge1.Size.Width, Me.PFelge1.Size.Height)
+                    grfcover.DrawImage(Felge1, PosFV, PosFH - PosY, Me.PFelge1.Size.Width, Me.PFelge1.Size.Height)
 
                     'Felge 2 X,Y
-                    grfcover.DrawImage(PFelge2, PosFVx, PosFHx - PosY, Me.PFelge2.Size.Width, Me.PFelge2.Size.Height)
+                    grfcover.DrawImage(Felge2, PosFVx, PosFHx - PosY, Me.PFelge2.Size.Width, Me.PFelge2.Size.Height)
 
                     'Fahrzeug X,Y
                     grfcover.DrawImage(PWagen, New Point(0, 0))
 
                 End Using
 
-                For Each Bild As Bitmap In {PWagen, PWagenSchatten, PReifen1, PReifen2, PFelge1, PFelge2}
+                For Each Bild As Bitmap In {PWagen, PWagenSchatten, Reifen1, Reifen2, Felge1, Felge2}
                     Bild.Dispose()
                 Next
                 If Me.PResult.Image IsNot Nothing Then Me.PResult.Image.Dispose()
                 ' The composite is written into files\HMICarD4 so the folder copy below takes it
                 ' along. It is deleted again only after the copy succeeds, so after an error it
                 ' stays there.
-                Me.PResult.Image = PResult
+                Me.PResult.Image = Ergebnis
 
                 'VERZEICHNIS FILES
                 Dim myfolder As String = Application.StartupPath & "\files"

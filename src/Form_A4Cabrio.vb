@@ -106,14 +106,14 @@ Public Class Form_A4Cabrio
 
 
         Dim ResultBild As Bitmap
-        Dim Bild1, Bild5, Bild6, Bild7 As Bitmap
+        Dim BildAuto, BildSchatten, BildReifen1, BildReifen2 As Bitmap
         Dim felge1, felge2 As Bitmap
 
 
-        Bild1 = New Bitmap(PCar.Image)
-        Bild5 = New Bitmap(PCarSchatten.Image)
-        Bild6 = New Bitmap(PReifen1.Image)
-        Bild7 = New Bitmap(PReifen2.Image)
+        BildAuto = New Bitmap(PCar.Image)
+        BildSchatten = New Bitmap(PCarSchatten.Image)
+        BildReifen1 = New Bitmap(PReifen1.Image)
+        BildReifen2 = New Bitmap(PReifen2.Image)
         felge1 = New Bitmap(PFelge1.Image)
         felge2 = New Bitmap(PFelge2.Image)
 
@@ -152,15 +152,15 @@ Public Class Form_A4Cabrio
         ' Layer order matters: shadow first, then tyres, then rims, and the car last so it covers
         ' the wheels wherever they overlap.
         Using graphics As Graphics = Graphics.FromImage(ResultBild)
-            graphics.DrawImage(Bild5, New Point(0, 0))
-            graphics.DrawImage(Bild6, New Point(37, 97 - yOffset))
-            graphics.DrawImage(Bild7, New Point(274, 97 - yOffset))
+            graphics.DrawImage(BildSchatten, New Point(0, 0))
+            graphics.DrawImage(BildReifen1, New Point(37, 97 - yOffset))
+            graphics.DrawImage(BildReifen2, New Point(274, 97 - yOffset))
             graphics.DrawImage(felge1, bildPosX1, bildPosY1 - yOffset, PFelge1.Size.Width, PFelge1.Size.Height)
             graphics.DrawImage(felge2, bildPosX2, bildPosY2 - yOffset, PFelge2.Size.Width, PFelge2.Size.Height)
-            graphics.DrawImage(Bild1, New Point(0, 0))
+            graphics.DrawImage(BildAuto, New Point(0, 0))
         End Using
 
-        For Each Bild As Bitmap In {Bild1, Bild5, Bild6, Bild7, felge1, felge2}
+        For Each Bild As Bitmap In {BildAuto, BildSchatten, BildReifen1, BildReifen2, felge1, felge2}
             Bild.Dispose()
         Next
         If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
@@ -236,14 +236,14 @@ Public Class Form_A4Cabrio
 
                 Dim yOffset = autoY - 33
 
-                Dim Bild1, Bild5, Bild6, Bild7 As Bitmap
+                Dim BildAuto, BildSchatten, BildReifen1, BildReifen2 As Bitmap
                 Dim felge1, felge2 As Bitmap
                 Dim ResultBild As Bitmap
 
-                Bild1 = New Bitmap(PCar.Image)
-                Bild5 = New Bitmap(PCarSchatten.Image) 'Schatten
-                Bild6 = New Bitmap(PReifen1.Image)
-                Bild7 = New Bitmap(PReifen2.Image)
+                BildAuto = New Bitmap(PCar.Image)
+                BildSchatten = New Bitmap(PCarSchatten.Image) 'Schatten
+                BildReifen1 = New Bitmap(PReifen1.Image)
+                BildReifen2 = New Bitmap(PReifen2.Image)
                 felge1 = New Bitmap(PFelge1.Image)
                 felge2 = New Bitmap(PFelge2.Image)
 
@@ -275,15 +275,15 @@ Public Class Form_A4Cabrio
                 End If
 
                 Using graphics As Graphics = Graphics.FromImage(ResultBild)
-                    graphics.DrawImage(Bild5, New Point(0, 0))
-                    graphics.DrawImage(Bild6, New Point(37, 97 - yOffset))
-                    graphics.DrawImage(Bild7, New Point(274, 97 - yOffset))
+                    graphics.DrawImage(BildSchatten, New Point(0, 0))
+                    graphics.DrawImage(BildReifen1, New Point(37, 97 - yOffset))
+                    graphics.DrawImage(BildReifen2, New Point(274, 97 - yOffset))
                     graphics.DrawImage(felge1, bildPosX1, bildPosY1 - yOffset, PFelge1.Size.Width, PFelge1.Size.Height)
                     graphics.DrawImage(felge2, bildPosX2, bildPosY2 - yOffset, PFelge2.Size.Width, PFelge2.Size.Height)
-                    graphics.DrawImage(Bild1, New Point(0, 0))
+                    graphics.DrawImage(BildAuto, New Point(0, 0))
                 End Using
 
-                For Each Bild As Bitmap In {Bild1, Bild5, Bild6, Bild7, felge1, felge2}
+                For Each Bild As Bitmap In {BildAuto, BildSchatten, BildReifen1, BildReifen2, felge1, felge2}
                     Bild.Dispose()
                 Next
                 If PResult.Image IsNot Nothing Then PResult.Image.Dispose()

@@ -102,15 +102,15 @@ Public Class Form_A5
     Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
         Dim kopie As Bitmap
 
-        ' noshadow is how far the car sits below its highest position plus 4, so it runs from 4
+        ' offset is how far the car sits below its highest position plus 4, so it runs from 4
         ' (Top 37) to 14 (Top 47). Tyres and rims stay fixed on screen, so in the composite they
-        ' move up as the car is lowered: 97 - noshadow = 130 - PCar.Top, e.g. Top 41 gives tyre y
+        ' move up as the car is lowered: 97 - offset = 130 - PCar.Top, e.g. Top 41 gives tyre y
         ' 89.
-        Dim noshadow = PCar.Location.Y - 33
+        Dim offset = PCar.Location.Y - 33
         kopie = New Bitmap(PCar.Image)
 
-        Dim wheelsmokeva As Bitmap
-        wheelsmokeva = New Bitmap(PCarSchatten.Image)
+        Dim schatten As Bitmap
+        schatten = New Bitmap(PCarSchatten.Image)
 
         Dim reifen1 As Bitmap
         reifen1 = New Bitmap(PReifen1.Image)
@@ -124,15 +124,15 @@ Public Class Form_A5
         Dim felge2 As Bitmap
         felge2 = New Bitmap(PFelge2.Image)
 
-        Dim zf As Bitmap
+        Dim ergebnis As Bitmap
         ' This is the same size as PCar at design time, so the body and shadow are drawn at 0,0
         ' with no offset.
-        zf = New Bitmap(378, 195)
+        ergebnis = New Bitmap(378, 195)
 
         Dim x1, y1, x2, y2 As Integer
 
         ' These offsets must match the sizes and positions set by the rim-size buttons. The x
-        ' values are the rim box Left minus 33, and for the front rim y1 - noshadow equals
+        ' values are the rim box Left minus 33, and for the front rim y1 - offset equals
         ' PFelge1.Top - PCar.Top. Any other width leaves all four at 0 and draws the rims in the
         ' corner.
         If PFelge1.Size.Width = 43 Then
@@ -160,27 +160,27 @@ Public Class Form_A5
         ' Layer order matters: the shadow goes first, then tyres, then rims, and the body goes
         ' last so it overlaps the wheel tops. Drawing the body earlier would put it behind the
         ' wheels.
-        Using g As Graphics = Graphics.FromImage(zf)
+        Using g As Graphics = Graphics.FromImage(ergebnis)
 
-            g.DrawImage(wheelsmokeva, New Point(0, 0))
+            g.DrawImage(schatten, New Point(0, 0))
 
-            g.DrawImage(reifen1, New Point(36, 97 - noshadow))
-            g.DrawImage(reifen2, New Point(272, 97 - noshadow))
+            g.DrawImage(reifen1, New Point(36, 97 - offset))
+            g.DrawImage(reifen2, New Point(272, 97 - offset))
 
-            g.DrawImage(felge1, x1, y1 - noshadow, PFelge1.Size.Width, PFelge1.Size.Height)
-            g.DrawImage(felge2, x2, y2 - noshadow, PFelge2.Size.Width, PFelge2.Size.Height)
+            g.DrawImage(felge1, x1, y1 - offset, PFelge1.Size.Width, PFelge1.Size.Height)
+            g.DrawImage(felge2, x2, y2 - offset, PFelge2.Size.Width, PFelge2.Size.Height)
 
             g.DrawImage(kopie, New Point(0, 0))
 
         End Using
 
-        For Each Bild As Bitmap In {kopie, wheelsmokeva, reifen1, reifen2, felge1, felge2}
+        For Each Bild As Bitmap In {kopie, schatten, reifen1, reifen2, felge1, felge2}
             Bild.Dispose()
         Next
         If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         ' The composite is stored before the dialog opens, so cancelling the dialog still replaces
         ' the previous result.
-        PResult.Image = zf
+        PResult.Image = ergebnis
 
         SaveFileDialog1.RestoreDirectory = True
 
@@ -254,11 +254,11 @@ Public Class Form_A5
 
                 Dim kopie As Bitmap
 
-                Dim noshadow = PCar.Location.Y - 33
+                Dim offset = PCar.Location.Y - 33
                 kopie = New Bitmap(PCar.Image)
 
-                Dim wheelsmokeva As Bitmap
-                wheelsmokeva = New Bitmap(PCarSchatten.Image)
+                Dim schatten As Bitmap
+                schatten = New Bitmap(PCarSchatten.Image)
 
                 Dim reifen1 As Bitmap
                 reifen1 = New Bitmap(PReifen1.Image)
@@ -272,8 +272,8 @@ Public Class Form_A5
                 Dim felge2 As Bitmap
                 felge2 = New Bitmap(PFelge2.Image)
 
-                Dim zf As Bitmap
-                zf = New Bitmap(378, 195)
+                Dim ergebnis As Bitmap
+                ergebnis = New Bitmap(378, 195)
 
                 Dim x1, y1, x2, y2 As Integer
 
@@ -299,33 +299,33 @@ Public Class Form_A5
                     y2 = 100
                 End If
 
-                Using g As Graphics = Graphics.FromImage(zf)
+                Using g As Graphics = Graphics.FromImage(ergebnis)
 
-                    g.DrawImage(wheelsmokeva, New Point(0, 0))
+                    g.DrawImage(schatten, New Point(0, 0))
 
-                    g.DrawImage(reifen1, New Point(36, 97 - noshadow))
-                    g.DrawImage(reifen2, New Point(272, 97 - noshadow))
+                    g.DrawImage(reifen1, New Point(36, 97 - offset))
+                    g.DrawImage(reifen2, New Point(272, 97 - offset))
 
-                    g.DrawImage(felge1, x1, y1 - noshadow, PFelge1.Size.Width, PFelge1.Size.Height)
-                    g.DrawImage(felge2, x2, y2 - noshadow, PFelge2.Size.Width, PFelge2.Size.Height)
+                    g.DrawImage(felge1, x1, y1 - offset, PFelge1.Size.Width, PFelge1.Size.Height)
+                    g.DrawImage(felge2, x2, y2 - offset, PFelge2.Size.Width, PFelge2.Size.Height)
 
                     g.DrawImage(kopie, New Point(0, 0))
 
                 End Using
 
-                For Each Bild As Bitmap In {kopie, wheelsmokeva, reifen1, reifen2, felge1, felge2}
+                For Each Bild As Bitmap In {kopie, schatten, reifen1, reifen2, felge1, felge2}
                     Bild.Dispose()
                 Next
                 If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
-                PResult.Image = zf
+                PResult.Image = ergebnis
 
-                Dim imagefile As String = Application.StartupPath & "\files"
+                Dim filesFolder As String = Application.StartupPath & "\files"
                 ' The composite is written into the HMICarD4 source folder so it goes out with the
                 ' helper files. It is deleted below only after a successful export.
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68168.png"), ImageFormat.Png)
 
                 d = 0
-                For Each filePath As String In Directory.GetFiles(imagefile, "*.*")
+                For Each filePath As String In Directory.GetFiles(filesFolder, "*.*")
 
                     d += 1
 
@@ -333,22 +333,22 @@ Public Class Form_A5
 
                 Try
 
-                    CopyDirectoryContents(imagefile + "\_screens", targetFolder + "_screens")
+                    CopyDirectoryContents(filesFolder + "\_screens", targetFolder + "_screens")
                     ProgressBar1.Value += (100 / d - 0.5).ToString("00")
 
-                    CopyDirectoryContents(imagefile + "\_utils", targetFolder + "_utils")
-                    CopyDirectoryContents(imagefile + "\backup", targetFolder + "backup")
-                    CopyDirectoryContents(imagefile + "\HMICarD4", targetFolder + "HMICarD4")
-                    CopyDirectoryContents(imagefile + "\splashscreens", targetFolder + "splashscreens")
+                    CopyDirectoryContents(filesFolder + "\_utils", targetFolder + "_utils")
+                    CopyDirectoryContents(filesFolder + "\backup", targetFolder + "backup")
+                    CopyDirectoryContents(filesFolder + "\HMICarD4", targetFolder + "HMICarD4")
+                    CopyDirectoryContents(filesFolder + "\splashscreens", targetFolder + "splashscreens")
                     ' Copies only the top-level files of the files folder, because the copy helper
                     ' does not recurse. Each subfolder therefore needs its own call above.
-                    CopyDirectoryContents(imagefile, targetFolder)
+                    CopyDirectoryContents(filesFolder, targetFolder)
 
                     ProgressBar1.Value = ProgressBar1.Maximum
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbCr & vbCr & "- GALRAVIO mindestens 2 Minuten laufen lassen" & vbCr & "- SD-Karte einstecken und Anweisungen folgen" & vbCr & "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ProgressBar1.Value = 0
 
-                    Dim fileName As String = imagefile + "\HMICarD4\68168.png"
+                    Dim fileName As String = filesFolder + "\HMICarD4\68168.png"
 
                     If (File.Exists(fileName)) Then
                         File.Delete(fileName)

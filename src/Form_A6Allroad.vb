@@ -336,35 +336,35 @@ Public Class Form_A6Allroad
                 If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 PResult.Image = coverBitmap
 
-                Dim appPath = Application.StartupPath & "\files"
+                Dim filesPath = Application.StartupPath & "\files"
 
                 ' The picture is written into files\HMICarD4 so that the HMICarD4 copy below
                 ' carries it to the card. It is deleted again only after a successful export.
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68158.png"), System.Drawing.Imaging.ImageFormat.Png)
 
                 d = 0
-                For Each file As String In System.IO.Directory.GetFiles(appPath, "*.*")
+                For Each file As String In System.IO.Directory.GetFiles(filesPath, "*.*")
                     d = d + 1
                 Next
 
 
                 Try
-                    CopyDirectoryContents(appPath & "\_screens", selectedFolderPath & "_screens")
+                    CopyDirectoryContents(filesPath & "\_screens", selectedFolderPath & "_screens")
 
 
                     ProgressBar1.Value += (100 / d - 0.5).ToString("00")
 
-                    CopyDirectoryContents(appPath & "\_utils", selectedFolderPath & "_utils")
+                    CopyDirectoryContents(filesPath & "\_utils", selectedFolderPath & "_utils")
 
-                    CopyDirectoryContents(appPath & "\backup", selectedFolderPath & "backup")
+                    CopyDirectoryContents(filesPath & "\backup", selectedFolderPath & "backup")
 
-                    CopyDirectoryContents(appPath & "\HMICarD4", selectedFolderPath & "HMICarD4")
-                    CopyDirectoryContents(appPath & "\splashscreens", selectedFolderPath & "splashscreens")
+                    CopyDirectoryContents(filesPath & "\HMICarD4", selectedFolderPath & "HMICarD4")
+                    CopyDirectoryContents(filesPath & "\splashscreens", selectedFolderPath & "splashscreens")
 
 
                     ' CopyDirectoryContents copies top-level files only, which is why each
                     ' subfolder is copied on its own above.
-                    CopyDirectoryContents(appPath, selectedFolderPath)
+                    CopyDirectoryContents(filesPath, selectedFolderPath)
 
                     ProgressBar1.Value = ProgressBar1.Maximum
 
@@ -378,7 +378,7 @@ Public Class Form_A6Allroad
 
                     Me.ProgressBar1.Value = 0
 
-                    Dim filePath = String.Concat(appPath, "\HMICarD4\68158.png")
+                    Dim filePath = String.Concat(filesPath, "\HMICarD4\68158.png")
 
                     If File.Exists(filePath) Then
                         File.Delete(filePath)

@@ -99,17 +99,17 @@ Public Class Form_A6Avant
     End Sub
 
     Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
-        ' KOTBH is how far the body has been lowered from Y = 33, from 0 to 10. The composite
-        ' draws the body at (0,0), so the tyres and rims are drawn KOTBH higher instead. For
-        ' example, Top = 37 gives KOTBH = 4, and the tyres are drawn at y = 93.
-        Dim KOTBH As Integer = PCar.Location.Y - 33
-        Dim PX As Bitmap = New Bitmap(PCar.Image)
-        Dim PS As Bitmap = New Bitmap(PCarSchatten.Image)
+        ' lowering is how far the body has been lowered from Y = 33, from 0 to 10. The composite
+        ' draws the body at (0,0), so the tyres and rims are drawn that much higher instead. For
+        ' example, Top = 37 gives lowering = 4, and the tyres are drawn at y = 93.
+        Dim lowering As Integer = PCar.Location.Y - 33
+        Dim car As Bitmap = New Bitmap(PCar.Image)
+        Dim shadow As Bitmap = New Bitmap(PCarSchatten.Image)
         Dim R1 As Bitmap = New Bitmap(PReifen1.Image)
         Dim R2 As Bitmap = New Bitmap(PReifen2.Image)
         Dim F1 As Bitmap = New Bitmap(PFelge1.Image)
         Dim F2 As Bitmap = New Bitmap(PFelge2.Image)
-        Dim PZ As Bitmap = New Bitmap(379, 197)
+        Dim result As Bitmap = New Bitmap(379, 197)
         Dim F1x, F2x, F1y, F2y As Integer
         ' The offsets are the front rim's screen position minus the body origin (33,33), for
         ' example (77,136) becomes (44,103). The width is only ever one of the four values set by
@@ -137,20 +137,20 @@ Public Class Form_A6Avant
         End If
         ' The drawing order matters. The shadow goes first and the body last, over tyres and rims,
         ' so the wheels show only where the body image is transparent.
-        Using g As Graphics = Graphics.FromImage(PZ)
-            g.DrawImage(PS, New Point(0, 0))
-            g.DrawImage(R1, New Point(37, 97 - KOTBH))
-            g.DrawImage(R2, New Point(271, 97 - KOTBH))
-            g.DrawImage(F1, F1x, F1y - KOTBH, PFelge1.Size.Width, PFelge1.Size.Height)
-            g.DrawImage(F2, F2x, F2y - KOTBH, PFelge2.Size.Width, PFelge2.Size.Height)
-            g.DrawImage(PX, New Point(0, 0))
+        Using g As Graphics = Graphics.FromImage(result)
+            g.DrawImage(shadow, New Point(0, 0))
+            g.DrawImage(R1, New Point(37, 97 - lowering))
+            g.DrawImage(R2, New Point(271, 97 - lowering))
+            g.DrawImage(F1, F1x, F1y - lowering, PFelge1.Size.Width, PFelge1.Size.Height)
+            g.DrawImage(F2, F2x, F2y - lowering, PFelge2.Size.Width, PFelge2.Size.Height)
+            g.DrawImage(car, New Point(0, 0))
         End Using
 
-        For Each Bild As Bitmap In {PX, PS, R1, R2, F1, F2}
+        For Each Bild As Bitmap In {car, shadow, R1, R2, F1, F2}
             Bild.Dispose()
         Next
         If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
-        PResult.Image = PZ
+        PResult.Image = result
 
         With SaveFileDialog1
             .RestoreDirectory = True
@@ -208,14 +208,14 @@ Public Class Form_A6Avant
             If .ShowDialog() = DialogResult.OK Then
                 Dim newFolder = FBD.SelectedPath
                 If Not newFolder.EndsWith(IO.Path.DirectorySeparatorChar) Then newFolder &= IO.Path.DirectorySeparatorChar
-                Dim KOTBH As Integer = PCar.Location.Y - 33
-                Dim PX As Bitmap = New Bitmap(PCar.Image)
-                Dim PS As Bitmap = New Bitmap(PCarSchatten.Image)
+                Dim lowering As Integer = PCar.Location.Y - 33
+                Dim car As Bitmap = New Bitmap(PCar.Image)
+                Dim shadow As Bitmap = New Bitmap(PCarSchatten.Image)
                 Dim R1 As Bitmap = New Bitmap(PReifen1.Image)
                 Dim R2 As Bitmap = New Bitmap(PReifen2.Image)
                 Dim F1 As Bitmap = New Bitmap(PFelge1.Image)
                 Dim F2 As Bitmap = New Bitmap(PFelge2.Image)
-                Dim PZ As Bitmap = New Bitmap(379, 197)
+                Dim result As Bitmap = New Bitmap(379, 197)
                 Dim F1x, F2x, F1y, F2y As Integer
                 If PFelge1.Size.Width = 43 Then
                     F1x = 44
@@ -238,19 +238,19 @@ Public Class Form_A6Avant
                     F2x = 275
                     F2y = 100
                 End If
-                Using g As Graphics = Graphics.FromImage(PZ)
-                    g.DrawImage(PS, New Point(0, 0))
-                    g.DrawImage(R1, New Point(37, 97 - KOTBH))
-                    g.DrawImage(R2, New Point(271, 97 - KOTBH))
-                    g.DrawImage(F1, F1x, F1y - KOTBH, PFelge1.Size.Width, PFelge1.Size.Height)
-                    g.DrawImage(F2, F2x, F2y - KOTBH, PFelge2.Size.Width, PFelge2.Size.Height)
-                    g.DrawImage(PX, New Point(0, 0))
+                Using g As Graphics = Graphics.FromImage(result)
+                    g.DrawImage(shadow, New Point(0, 0))
+                    g.DrawImage(R1, New Point(37, 97 - lowering))
+                    g.DrawImage(R2, New Point(271, 97 - lowering))
+                    g.DrawImage(F1, F1x, F1y - lowering, PFelge1.Size.Width, PFelge1.Size.Height)
+                    g.DrawImage(F2, F2x, F2y - lowering, PFelge2.Size.Width, PFelge2.Size.Height)
+                    g.DrawImage(car, New Point(0, 0))
                 End Using
-                For Each Bild As Bitmap In {PX, PS, R1, R2, F1, F2}
+                For Each Bild As Bitmap In {car, shadow, R1, R2, F1, F2}
                     Bild.Dispose()
                 Next
                 If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
-                PResult.Image = PZ
+                PResult.Image = result
                 Dim strPath As String = Application.StartupPath & "\files"
                 ' The composite is written into the application's own files\HMICarD4 folder, so
                 ' the copy below carries it to the card. It is removed again only after a

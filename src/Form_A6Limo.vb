@@ -134,15 +134,15 @@ Public Class Form_A6Limo
         offset = ycar - 33
 
         ' Positionen der einzelnen Parts festlegen
-        Dim bit1 As Bitmap = New Bitmap(PCar.Image)
-        Dim bit5 As Bitmap = New Bitmap(PCarSchatten.Image)
-        Dim bit2 As Bitmap = New Bitmap(PReifen1.Image)
-        Dim bit3 As Bitmap = New Bitmap(PReifen2.Image)
-        Dim bit6 As Bitmap = New Bitmap(PFelge1.Image)
-        Dim bit7 As Bitmap = New Bitmap(PFelge2.Image)
+        Dim bitAuto As Bitmap = New Bitmap(PCar.Image)
+        Dim bitSchatten As Bitmap = New Bitmap(PCarSchatten.Image)
+        Dim bitReifen1 As Bitmap = New Bitmap(PReifen1.Image)
+        Dim bitReifen2 As Bitmap = New Bitmap(PReifen2.Image)
+        Dim bitFelge1 As Bitmap = New Bitmap(PFelge1.Image)
+        Dim bitFelge2 As Bitmap = New Bitmap(PFelge2.Image)
 
         ' Neuen Canvas erstellen
-        Dim bit0 As Bitmap = New Bitmap(378, 195)
+        Dim bitErgebnis As Bitmap = New Bitmap(378, 195)
 
         ' Verschiedene Felgengrössen
         Dim PTX1 As Integer   ' X-Container Felge 1
@@ -177,28 +177,28 @@ Public Class Form_A6Limo
 
         ' The drawing order is the layering. Later images paint over earlier ones, so the shadow
         ' ends up at the bottom and the car on top of the tyres and rims.
-        Using canvas As Graphics = Graphics.FromImage(bit0)
+        Using canvas As Graphics = Graphics.FromImage(bitErgebnis)
             ' Schatten unter Fahrzeug
-            canvas.DrawImage(bit5, New Point(0, 0)) 'x,y
+            canvas.DrawImage(bitSchatten, New Point(0, 0)) 'x,y
 
             ' Reifen links und rechts (hinten)
-            canvas.DrawImage(bit2, New Point(37, 97 - offset)) 'x,y
-            canvas.DrawImage(bit3, New Point(271, 97 - offset)) 'x,y
+            canvas.DrawImage(bitReifen1, New Point(37, 97 - offset)) 'x,y
+            canvas.DrawImage(bitReifen2, New Point(271, 97 - offset)) 'x,y
 
             ' Felgen links und rechts (hinten)
-            canvas.DrawImage(bit6, PTX1, PTY1 - offset, PFelge1.Size.Width, PFelge1.Size.Height) 'man könnte hier "PFelge1.Image.Width, PFelge1.Image.Height" einsetzen, dann nimmt es die Original-Bildgrösse
-            canvas.DrawImage(bit7, PTX2, PTY2 - offset, PFelge2.Size.Width, PFelge2.Size.Height) 'x,y
+            canvas.DrawImage(bitFelge1, PTX1, PTY1 - offset, PFelge1.Size.Width, PFelge1.Size.Height) 'man könnte hier "PFelge1.Image.Width, PFelge1.Image.Height" einsetzen, dann nimmt es die Original-Bildgrösse
+            canvas.DrawImage(bitFelge2, PTX2, PTY2 - offset, PFelge2.Size.Width, PFelge2.Size.Height) 'x,y
 
             ' Fahrzeug
-            canvas.DrawImage(bit1, New Point(0, 0)) 'x,y
+            canvas.DrawImage(bitAuto, New Point(0, 0)) 'x,y
         End Using
 
-        For Each Bild As Bitmap In {bit1, bit5, bit2, bit3, bit6, bit7}
+        For Each Bild As Bitmap In {bitAuto, bitSchatten, bitReifen1, bitReifen2, bitFelge1, bitFelge2}
             Bild.Dispose()
         Next
         If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
         ' Bild anzeigen
-        PResult.Image = bit0
+        PResult.Image = bitErgebnis
 
         With SaveFileDialog1
             .RestoreDirectory = True
@@ -285,15 +285,15 @@ Public Class Form_A6Limo
                 offset = ycar - 33
 
                 ' Positionen der einzelnen Parts festlegen
-                Dim bit1 As Bitmap = New Bitmap(PCar.Image)
-                Dim bit5 As Bitmap = New Bitmap(PCarSchatten.Image)
-                Dim bit2 As Bitmap = New Bitmap(PReifen1.Image)
-                Dim bit3 As Bitmap = New Bitmap(PReifen2.Image)
-                Dim bit6 As Bitmap = New Bitmap(PFelge1.Image)
-                Dim bit7 As Bitmap = New Bitmap(PFelge2.Image)
+                Dim bitAuto As Bitmap = New Bitmap(PCar.Image)
+                Dim bitSchatten As Bitmap = New Bitmap(PCarSchatten.Image)
+                Dim bitReifen1 As Bitmap = New Bitmap(PReifen1.Image)
+                Dim bitReifen2 As Bitmap = New Bitmap(PReifen2.Image)
+                Dim bitFelge1 As Bitmap = New Bitmap(PFelge1.Image)
+                Dim bitFelge2 As Bitmap = New Bitmap(PFelge2.Image)
 
                 ' Neuen Canvas erstellen
-                Dim bit0 As Bitmap = New Bitmap(378, 195)
+                Dim bitErgebnis As Bitmap = New Bitmap(378, 195)
 
                 ' Verschiedene Felgengrössen
                 Dim PTX1 As Integer   ' X-Container Felge 1
@@ -323,31 +323,31 @@ Public Class Form_A6Limo
                     PTY2 = 100
                 End If
 
-                Using canvas As Graphics = Graphics.FromImage(bit0)
+                Using canvas As Graphics = Graphics.FromImage(bitErgebnis)
                     ' Schatten unter Fahrzeug
-                    canvas.DrawImage(bit5, New Point(0, 0)) 'x,y
+                    canvas.DrawImage(bitSchatten, New Point(0, 0)) 'x,y
 
                     ' Reifen links und rechts (hinten)
-                    canvas.DrawImage(bit2, New Point(37, 97 - offset)) 'x,y
-                    canvas.DrawImage(bit3, New Point(271, 97 - offset)) 'x,y
+                    canvas.DrawImage(bitReifen1, New Point(37, 97 - offset)) 'x,y
+                    canvas.DrawImage(bitReifen2, New Point(271, 97 - offset)) 'x,y
 
                     ' Felgen links und rechts (hinten)
-                    canvas.DrawImage(bit6, PTX1, PTY1 - offset, PFelge1.Size.Width, PFelge1.Size.Height) 'man könnte hier "PFelge1.Image.Width, PFelge1.Image.Height" einsetzen, dann nimmt es die Original-Bildgrösse
-                    canvas.DrawImage(bit7, PTX2, PTY2 - offset, PFelge2.Size.Width, PFelge2.Size.Height) 'x,y
+                    canvas.DrawImage(bitFelge1, PTX1, PTY1 - offset, PFelge1.Size.Width, PFelge1.Size.Height) 'man könnte hier "PFelge1.Image.Width, PFelge1.Image.Height" einsetzen, dann nimmt es die Original-Bildgrösse
+                    canvas.DrawImage(bitFelge2, PTX2, PTY2 - offset, PFelge2.Size.Width, PFelge2.Size.Height) 'x,y
 
                     ' Fahrzeug
-                    canvas.DrawImage(bit1, New Point(0, 0)) 'x,y
+                    canvas.DrawImage(bitAuto, New Point(0, 0)) 'x,y
                 End Using
 
-                For Each Bild As Bitmap In {bit1, bit5, bit2, bit3, bit6, bit7}
+                For Each Bild As Bitmap In {bitAuto, bitSchatten, bitReifen1, bitReifen2, bitFelge1, bitFelge2}
                     Bild.Dispose()
                 Next
                 If PResult.Image IsNot Nothing Then PResult.Image.Dispose()
                 ' Bild anzeigen
-                PResult.Image = bit0
+                PResult.Image = bitErgebnis
 
                 ' Fahrzeug in HMICar-Ordner exportieren
-                Dim startingPathImage As String = Application.StartupPath & "\files"
+                Dim filesPath As String = Application.StartupPath & "\files"
                 ' The composed PNG is written into files\HMICarD4 so that the HMICarD4 copy below
                 ' carries it to the card.
                 PResult.Image.Save(IO.Path.Combine(Application.StartupPath, "files", "HMICarD4", "68153.png"), ImageFormat.Png)
@@ -358,7 +358,7 @@ Public Class Form_A6Limo
                 ' Ordnerinhalt zählen
                 ' Only top-level files are counted; subfolders are not.
                 d = 0
-                For Each file As String In Directory.GetFiles(startingPathImage, "*.*")
+                For Each file As String In Directory.GetFiles(filesPath, "*.*")
                     d = d + 1
 
                 Next
@@ -366,17 +366,17 @@ Public Class Form_A6Limo
                 Try
 
                     ' Kopiervorgang mit ProgressBar-Simulation
-                    CopyDirectoryContents(startingPathImage & "\_screens", folder & "_screens")
+                    CopyDirectoryContents(filesPath & "\_screens", folder & "_screens")
                     ' One step is 100/d - 0.5 rounded to two digits. For example, with d = 3 this
                     ' gives 32.83, which becomes 33.
                     ProgressBar1.Value = ProgressBar1.Value + (100 / d - 0.5).ToString("00")
-                    CopyDirectoryContents(startingPathImage & "\_utils", folder & "_utils")
-                    CopyDirectoryContents(startingPathImage & "\backup", folder & "backup")
-                    CopyDirectoryContents(startingPathImage & "\HMICarD4", folder & "HMICarD4")
-                    CopyDirectoryContents(startingPathImage & "\splashscreens", folder & "splashscreens")
+                    CopyDirectoryContents(filesPath & "\_utils", folder & "_utils")
+                    CopyDirectoryContents(filesPath & "\backup", folder & "backup")
+                    CopyDirectoryContents(filesPath & "\HMICarD4", folder & "HMICarD4")
+                    CopyDirectoryContents(filesPath & "\splashscreens", folder & "splashscreens")
                     ' This copies the top-level files of the files folder into the chosen folder
                     ' itself.
-                    CopyDirectoryContents(startingPathImage, folder)
+                    CopyDirectoryContents(filesPath, folder)
 
                     ProgressBar1.Value = ProgressBar1.Maximum
                     MessageBox.Show("Export auf SD-Karte erfolgreich fertiggestellt." & vbNewLine & vbNewLine & "- GALRAVIO mindestens 2 Minuten laufen lassen" & vbNewLine & "- SD-Karte einstecken und Anweisungen folgen" & vbNewLine & "- Nach erfolgreichem Beenden, GALRAVIO-Reset durchführen", "GALRAVIO-Cardesigner", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -384,7 +384,7 @@ Public Class Form_A6Limo
                     ' The bar is only reset after the message box is closed.
                     ProgressBar1.Value = 0
 
-                    Dim FILE_NAME As String = startingPathImage & "\HMICarD4\68153.png"
+                    Dim FILE_NAME As String = filesPath & "\HMICarD4\68153.png"
 
                     ' The PNG is removed only after a successful export. If a copy throws, it
                     ' stays in files\HMICarD4.

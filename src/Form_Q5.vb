@@ -111,10 +111,10 @@ Public Class Form_Q5
         ' the lowest allowed Y=46 it gives 13, so the tyres land at 84. A lowered car therefore
         ' shows the wheels higher inside the body.
         Dim intDiff As Integer = intField - 33 'Differenz bestimmen um Fahrzeug auf Template zu setzen
-        Dim i1 As Integer
-        Dim i2 As Integer
-        Dim i3 As Integer
-        Dim i4 As Integer
+        Dim x1 As Integer
+        Dim y1 As Integer
+        Dim x2 As Integer
+        Dim y2 As Integer
         Dim bmpAuto As New Bitmap(PCar.Image)
 
         Dim bmpAutoSchatt As New Bitmap(PCarSchatten.Image)
@@ -130,26 +130,26 @@ Public Class Form_Q5
         If PFelge1.Size.Width = 43 Then
             ' Each set is the on-form rim position minus PCar's start position of 58,33. For 19",
             ' the form position 93,135 becomes 35,102. If the width matches none of 43/45/47/49,
-            ' i1 to i4 stay 0.
-            i1 = 36
-            i2 = 103
-            i3 = 245
-            i4 = 103
+            ' x1 to y2 stay 0.
+            x1 = 36
+            y1 = 103
+            x2 = 245
+            y2 = 103
         ElseIf PFelge1.Size.Width = 45 Then
-            i1 = 35
-            i2 = 102
-            i3 = 244
-            i4 = 102
+            x1 = 35
+            y1 = 102
+            x2 = 244
+            y2 = 102
         ElseIf PFelge1.Size.Width = 47 Then
-            i1 = 34
-            i2 = 101
-            i3 = 243
-            i4 = 101
+            x1 = 34
+            y1 = 101
+            x2 = 243
+            y2 = 101
         ElseIf PFelge1.Size.Width = 49 Then
-            i1 = 33
-            i2 = 100
-            i3 = 242
-            i4 = 100
+            x1 = 33
+            y1 = 100
+            x2 = 242
+            y2 = 100
         End If
 
 
@@ -164,8 +164,8 @@ Public Class Form_Q5
             graph.DrawImage(bmpReifenHa, New Point(238, 97 - intDiff))
             ' Rims are scaled to the current PFelge size, so an imported PNG of any resolution
             ' fits the chosen rim size.
-            graph.DrawImage(bmpFelgeVa, i1, i2 - intDiff, PFelge1.Size.Width, PFelge1.Size.Height)
-            graph.DrawImage(bmpFelgeHa, i3, i4 - intDiff, PFelge2.Size.Width, PFelge2.Size.Height)
+            graph.DrawImage(bmpFelgeVa, x1, y1 - intDiff, PFelge1.Size.Width, PFelge1.Size.Height)
+            graph.DrawImage(bmpFelgeHa, x2, y2 - intDiff, PFelge2.Size.Width, PFelge2.Size.Height)
             graph.DrawImage(bmpAuto, New Point(0, 0))
 
         Finally
@@ -253,10 +253,10 @@ Public Class Form_Q5
                 'Fahrzeug auf Template Posieren
                 Dim intField As Integer = PCar.Location.Y 'für Yaxis des Fahrzeuges
                 Dim intDiff As Integer = intField - 33 'Differenz bestimmen um Fahrzeug auf Template zu setzen
-                Dim i1 As Integer
-                Dim i2 As Integer
-                Dim i3 As Integer
-                Dim i4 As Integer
+                Dim x1 As Integer
+                Dim y1 As Integer
+                Dim x2 As Integer
+                Dim y2 As Integer
 
                 Dim bmpAuto As New Bitmap(PCar.Image)
                 Dim bmpAutoSchatt As New Bitmap(PCarSchatten.Image)
@@ -268,25 +268,25 @@ Public Class Form_Q5
 
                 'Positionspunkte für Felgen bestimmen
                 If PFelge1.Size.Width = 43 Then
-                    i1 = 36
-                    i2 = 103
-                    i3 = 245
-                    i4 = 103
+                    x1 = 36
+                    y1 = 103
+                    x2 = 245
+                    y2 = 103
                 ElseIf PFelge1.Size.Width = 45 Then
-                    i1 = 35
-                    i2 = 102
-                    i3 = 244
-                    i4 = 102
+                    x1 = 35
+                    y1 = 102
+                    x2 = 244
+                    y2 = 102
                 ElseIf PFelge1.Size.Width = 47 Then
-                    i1 = 34
-                    i2 = 101
-                    i3 = 243
-                    i4 = 101
+                    x1 = 34
+                    y1 = 101
+                    x2 = 243
+                    y2 = 101
                 ElseIf PFelge1.Size.Width = 49 Then
-                    i1 = 33
-                    i2 = 100
-                    i3 = 242
-                    i4 = 100
+                    x1 = 33
+                    y1 = 100
+                    x2 = 242
+                    y2 = 100
                 End If
 
                 Dim graph As Graphics = Graphics.FromImage(bmpNew)
@@ -296,8 +296,8 @@ Public Class Form_Q5
                     graph.DrawImage(bmpAutoSchatt, New Point(0, 0))
                     graph.DrawImage(bmpReifenVa, New Point(29, 97 - intDiff))
                     graph.DrawImage(bmpReifenHa, New Point(238, 97 - intDiff))
-                    graph.DrawImage(bmpFelgeVa, i1, i2 - intDiff, PFelge1.Size.Width, PFelge1.Size.Height)
-                    graph.DrawImage(bmpFelgeHa, i3, i4 - intDiff, PFelge2.Size.Width, PFelge2.Size.Height)
+                    graph.DrawImage(bmpFelgeVa, x1, y1 - intDiff, PFelge1.Size.Width, PFelge1.Size.Height)
+                    graph.DrawImage(bmpFelgeHa, x2, y2 - intDiff, PFelge2.Size.Width, PFelge2.Size.Height)
                     graph.DrawImage(bmpAuto, New Point(0, 0))
 
                 Finally
@@ -324,8 +324,8 @@ Public Class Form_Q5
                 Dim TargetScreens As String = Zielpfad & "_screens"
                 Dim TargetScripts As String = Zielpfad & "_utils"
                 Dim TargetBackup As String = Zielpfad & "backup"
-                Dim TargetDirect As String = Zielpfad & "HMICarD4"
-                Dim Targetpixelw As String = Zielpfad & "splashscreens"
+                Dim TargetHMICarD4 As String = Zielpfad & "HMICarD4"
+                Dim TargetSplashscreens As String = Zielpfad & "splashscreens"
                 Try
 
                     CopyDirectoryContents(Quellpfad & "\_screens", TargetScreens)
@@ -334,8 +334,8 @@ Public Class Form_Q5
                     ProgressBar1.Value = ProgressBar1.Value + ((100 / d) - 0.5).ToString("00")
                     CopyDirectoryContents(Quellpfad & "\_utils", TargetScripts)
                     CopyDirectoryContents(Quellpfad & "\backup", TargetBackup)
-                    CopyDirectoryContents(Quellpfad & "\HMICarD4", TargetDirect)
-                    CopyDirectoryContents(Quellpfad & "\splashscreens", Targetpixelw)
+                    CopyDirectoryContents(Quellpfad & "\HMICarD4", TargetHMICarD4)
+                    CopyDirectoryContents(Quellpfad & "\splashscreens", TargetSplashscreens)
                     ' Top-level files are copied after the subfolders. Subfolders of Quellpfad are
                     ' not copied by this call.
                     CopyDirectoryContents(Quellpfad, Zielpfad)
