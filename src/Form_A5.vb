@@ -18,8 +18,8 @@ Public Class Form_A5
     Private Sub Form_A5_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' An alpha of 30 out of 255 gives the panel a faint white tint.
         Panel2.BackColor = Color.FromArgb(30, 255, 255, 255)
-        Me.Text = "GALRAVIO-Cardesigner" + " | Audi " + "A5 (8F) Coupé"
-        copyright.Text = "© 2023 Tuning-Portal.example" & " | " & "V" & myFileVersionInfo.FileVersion
+        Me.Text = "GALRAVIO-Cardesigner | Audi A5 (8F) Coupé"
+        copyright.Text = "© 2023 Tuning-Portal.example | V" & myFileVersionInfo.FileVersion
         ' 37 is the highest position and 47 the lowest. Each click moves the car by 2 pixels, so
         ' there are five steps between them.
         If PCar.Location.Y = 37 Then
